@@ -89,13 +89,13 @@ Public Class Main
                 Process.Start(processInfo)
             Catch ex As Exception
                 MessageBox.Show("This application requires administrator privileges. Please run the application as an administrator.", "Elevation Required", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Main.Inform(Color.Red, "This application requires administrator privileges. Please run the application as an administrator." & ex.Message & " stack: " & ex.StackTrace)
+                Me.Inform(Color.Red, "This application requires administrator privileges. Please run the application as an administrator." & ex.Message & " stack: " & ex.StackTrace)
             End Try
             ' Exit is called whether or not the elevated copy started. It returns to the caller,
             ' so Main_Load still runs its remaining steps in this process.
             Application.Exit()
         Else
-            Main.Inform(Color.Black, "Application is running as administrator")
+            Me.Inform(Color.Black, "Application is running as administrator")
         End If
     End Sub
     Private Sub DGV_MainTBL_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DGV_MainTBL.CellMouseClick
@@ -139,15 +139,15 @@ Public Class Main
                 contextMenu.Show(Cursor.Position)
             End If
         Catch ex As Exception
-            Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while handling the cell mouse click event with message: " & ex.Message)
-            Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while handling the cell mouse click event with stack trace: " & ex.StackTrace)
+            Me.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while handling the cell mouse click event with message: " & ex.Message)
+            Me.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while handling the cell mouse click event with stack trace: " & ex.StackTrace)
         End Try
     End Sub
     Private Sub Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Version.Text is "V: {0}.{1:00}", so version 1.5 shows as "V: 1.05".
         Version.Text = String.Format(Version.Text, My.Application.Info.Version.Major, My.Application.Info.Version.Minor)
         CheckAndRunElevated()
-        Main.Inform(Color.Black, "Application started")
+        Me.Inform(Color.Black, "Application started")
         CheckSettingReg()
 
         AddHandler DGV_MainTBL.ColumnHeaderMouseClick, AddressOf DGV_MainTBL_ColumnHeaderMouseClick
@@ -158,15 +158,15 @@ Public Class Main
             Dim sortDirection As ListSortDirection = ListSortDirection.Ascending
 
             ' Check if the column is already sorted
-            If dgv.SortedColumn IsNot Nothing AndAlso dgv.SortedColumn.Index = e.ColumnIndex AndAlso dgv.SortOrder = SortOrder.None Then
+            If dgv.SortedColumn IsNot Nothing AndAlso dgv.SortedColumn.Index = e.ColumnIndex AndAlso dgv.SortOrder = System.Windows.Forms.SortOrder.None Then
                 sortDirection = ListSortDirection.Descending
             End If
 
             ' Perform sorting on the specific column
             dgv.Sort(dgv.Columns(e.ColumnIndex), sortDirection)
         Catch ex As Exception
-            Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while sorting records with message: " & ex.Message)
-            Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while sorting records with stack trace: " & ex.StackTrace)
+            Me.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while sorting records with message: " & ex.Message)
+            Me.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while sorting records with stack trace: " & ex.StackTrace)
         End Try
     End Sub
     ''' <summary>
@@ -197,10 +197,10 @@ Public Class Main
                 REGSettingsLogFilePath = If(LocalRegSettingsLogging.GetValue("LogReportFile"), "DefaultLogReportFile").ToString()
                 REGSettingsVeltanixSearchArgs = If(LocalRegSettings.GetValue("VeltanixSearchArgs"), "DefaultVeltanixSearchArgs").ToString()
 
-                Main.Inform(Color.Black, "Settings loaded successfully. REGSettingsDBname = " + REGSettingsDBname)
+                My.Forms.Main.Inform(Color.Black, "Settings loaded successfully. REGSettingsDBname = " + REGSettingsDBname)
             Catch ex As Exception
-                Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while saving records with message: " & ex.Message)
-                Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while saving records with stack trace: " & ex.StackTrace)
+                My.Forms.Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while saving records with message: " & ex.Message)
+                My.Forms.Main.Inform(Color.Red, "Error @ line " & GetLineNumber() & " while saving records with stack trace: " & ex.StackTrace)
                 Return False
             End Try
         Else
@@ -210,9 +210,9 @@ Public Class Main
         Return True
     End Function
     Private Sub MBTN_UpdateData_Click(sender As Object, e As EventArgs) Handles MBTN_UpdateData.Click
-        Main.Inform(Color.Black, "Connecting to Veltanix ...")
+        Me.Inform(Color.Black, "Connecting to Veltanix ...")
         queryString = REGSettingsVeltanixSearchArgs
-        Main.Inform(Color.Black, "API url: " + apiUrl + queryString)
+        Me.Inform(Color.Black, "API url: " + apiUrl + queryString)
         UpdateAllData("", "")
     End Sub
     ''' <summary>
@@ -239,8 +239,8 @@ Public Class Main
                 ProcData(VeltanixPruducts)
             End If
         Catch ex As Exception
-            Main.Inform(Color.Red, "ERROR 88: " & ex.Message)
-            Main.Inform(Color.Red, "ERROR 88: " & ex.StackTrace)
+            Me.Inform(Color.Red, "ERROR 88: " & ex.Message)
+            Me.Inform(Color.Red, "ERROR 88: " & ex.StackTrace)
         End Try
         Try
             If ProductID <> "" And langID <> "" Then
@@ -259,9 +259,9 @@ Public Class Main
                     End If
                 Next
             End If
-            Main.Inform(Color.DarkGreen, "Veltanix data recived and processed successfully.")
+            Me.Inform(Color.DarkGreen, "Veltanix data recived and processed successfully.")
         Catch ex As Exception
-            Main.Inform(Color.Red, "ERROR 221: " & ex.Message & " stack: " & ex.StackTrace)
+            Me.Inform(Color.Red, "ERROR 221: " & ex.Message & " stack: " & ex.StackTrace)
         End Try
     End Sub
 
@@ -296,7 +296,7 @@ Public Class Main
     ''' </summary>
     Function RetrieveDataFromDB() As System.Data.DataTable
         DBdata.Clear()
-        Main.Inform(Color.Black, "Connecting to local DB ...")
+        Me.Inform(Color.Black, "Connecting to local DB ...")
         Try
 
             Dim _connectionToChemiuData As String
@@ -309,13 +309,13 @@ Public Class Main
             Dim selectAdapter As New SqlDataAdapter(selectCommand)
 
             selectAdapter.Fill(DBdata)
-            Main.Inform(Color.Black, "Processing results ...")
+            Me.Inform(Color.Black, "Processing results ...")
             conToChemiuData.Close()
 
         Catch ex As SqlException
-            Main.Inform(Color.OrangeRed, "NCE021sql" + ex.Message)
+            Me.Inform(Color.OrangeRed, "NCE021sql" + ex.Message)
         Catch ex As Exception
-            Main.Inform(Color.Red, "NCE021ex" + ex.Message)
+            Me.Inform(Color.Red, "NCE021ex" + ex.Message)
         End Try
         Return DBdata
     End Function
@@ -329,7 +329,7 @@ Public Class Main
         ' Columns from an earlier database fill must go, and adding a column name that already
         ' exists throws DuplicateNameException.
         DBdata.Columns.Clear()
-        Main.Inform(Color.Black, "Reading local registry ...")
+        Me.Inform(Color.Black, "Reading local registry ...")
 
         DBdata.Columns.Add("ProductCode")
         DBdata.Columns.Add("Lang")
@@ -483,9 +483,9 @@ Public Class Main
                 Next
             End If
         Catch ex As Exception
-            Main.Inform(Color.Red, "ERROR 1188: " & ex.Message)
+            Me.Inform(Color.Red, "ERROR 1188: " & ex.Message)
         End Try
-        Main.Inform(Color.Black, "Processing results ...")
+        Me.Inform(Color.Black, "Processing results ...")
         Return DBdata
     End Function
     Function ProcData(ByVal incData As Newtonsoft.Json.Linq.JArray) As Integer
@@ -495,10 +495,10 @@ Public Class Main
         ' whatever DBdata held before.
         If REGSettingsStorType = "DB" Then
             RetrieveDataFromDB()
-            Main.Inform(Color.Black, "DB data loaded")
+            Me.Inform(Color.Black, "DB data loaded")
         ElseIf REGSettingsStorType = "Local" Then
             RetrieveDataFromREG()
-            Main.Inform(Color.Black, "Local data loaded")
+            Me.Inform(Color.Black, "Local data loaded")
         End If
         Dim recCounter As Integer = 0
         Try
@@ -658,11 +658,11 @@ Public Class Main
             Else
                 MBTN_UpdateAll.Enabled = False
             End If
-            Main.Inform(Color.Black, "Total results: " & recCounter)
+            Me.Inform(Color.Black, "Total results: " & recCounter)
 
         Catch ex As Exception
-            Main.Inform(Color.Red, "EXE Error: " & ex.Message)
-            Main.Inform(Color.Red, "EXE Stack: " & ex.StackTrace)
+            Me.Inform(Color.Red, "EXE Error: " & ex.Message)
+            Me.Inform(Color.Red, "EXE Stack: " & ex.StackTrace)
         End Try
         Return recCounter
     End Function
@@ -762,7 +762,7 @@ Public Class Main
     Delegate Sub AppendBoxDelegate(TB As RichTextBox, txt As String)
 
     Private Sub MBTN_Exit_Click(sender As Object, e As EventArgs) Handles MBTN_Exit.Click
-        Main.Inform(Color.Black, "Exiting ...")
+        Me.Inform(Color.Black, "Exiting ...")
         Me.Close()
     End Sub
 
@@ -812,10 +812,10 @@ Public Class Main
 
         ' Check if the operation was cancelled
         If updateDialog.CancelRequested Then
-            Main.Inform(Color.Black, "Operation cancelled by user.")
+            Me.Inform(Color.Black, "Operation cancelled by user.")
             MBTN_UpdateData.PerformClick()
         Else
-            Main.Inform(Color.DarkGreen, "All records processed successfully. Refreshing table ...")
+            Me.Inform(Color.DarkGreen, "All records processed successfully. Refreshing table ...")
             MBTN_UpdateData.PerformClick()
         End If
     End Sub
@@ -860,12 +860,12 @@ Public Class Main
             DGV_MainTBL.Columns(4).Width = 350
             DGV_MainTBL.Columns(5).Width = 50
             DGV_MainTBL.Columns(6).Width = 150
-            Main.Inform(Color.Black, "Loading DB data")
+            Me.Inform(Color.Black, "Loading DB data")
 
         Catch ex As SqlException
-            Main.Inform(Color.OrangeRed, "NCE021sql" + ex.Message)
+            Me.Inform(Color.OrangeRed, "NCE021sql" + ex.Message)
         Catch ex As Exception
-            Main.Inform(Color.Red, "NCE021ex" + ex.Message)
+            Me.Inform(Color.Red, "NCE021ex" + ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -873,8 +873,8 @@ Public Class Main
     ''' cells are passed to RecInfo in column order.
     ''' </summary>
     Public Function Viewdata()
-        Main.Inform(Color.Black, "")
-        Main.Inform(Color.Black, "Creating view for product: " & DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString & " " & DGV_MainTBL.SelectedRows(0).Cells(1).Value.ToString)
+        Me.Inform(Color.Black, "")
+        Me.Inform(Color.Black, "Creating view for product: " & DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString & " " & DGV_MainTBL.SelectedRows(0).Cells(1).Value.ToString)
 
         Dim RecInfoDia As New RecInfo(DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString,
                                           DGV_MainTBL.SelectedRows(0).Cells(1).Value.ToString,
@@ -894,8 +894,8 @@ Public Class Main
     ''' </summary>
     Public Function SaveData()
 
-        Main.Inform(Color.Black, "")
-        Main.Inform(Color.OrangeRed, "Importing record: " & DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString & " " & DGV_MainTBL.SelectedRows(0).Cells(1).Value.ToString)
+        Me.Inform(Color.Black, "")
+        Me.Inform(Color.OrangeRed, "Importing record: " & DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString & " " & DGV_MainTBL.SelectedRows(0).Cells(1).Value.ToString)
 
         SaveVeltanixData.LabelModel(DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString,
                                    DGV_MainTBL.SelectedRows(0).Cells(2).Value.ToString,
@@ -910,15 +910,15 @@ Public Class Main
         ' menuItem still holds the item built at right-click time. An Overwrite action logs no
         ' completion line.
         If menuItem.Text = "Import" Then
-            Main.Inform(Color.DarkGreen, "Record id:" & SelProductCode & " imported successfully")
+            Me.Inform(Color.DarkGreen, "Record id:" & SelProductCode & " imported successfully")
         ElseIf menuItem.Text = "Update" Then
-            Main.Inform(Color.DarkGreen, "Record id:" & SelProductCode & " updated successfully")
+            Me.Inform(Color.DarkGreen, "Record id:" & SelProductCode & " updated successfully")
         End If
         Return True
     End Function
     'Setings section
     Private Sub MTB_Settings_Click(sender As Object, e As EventArgs) Handles MTB_Settings.Click
-        Dim SettingsForm As New Settings
+        Dim SettingsForm As New InstallREG
         SettingsForm.ShowDialog()
     End Sub
 
@@ -938,7 +938,7 @@ Public Class Main
     End Sub
 
     Private Sub MBTN_GetAll_Click(sender As Object, e As EventArgs) Handles MBTN_GetAll.Click
-        Main.Inform(Color.Black, "Process all data start")
+        Me.Inform(Color.Black, "Process all data start")
         ProcessAllRecords()
     End Sub
     ''' <summary>

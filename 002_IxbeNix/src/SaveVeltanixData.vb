@@ -417,12 +417,12 @@ Public Class SaveVeltanixData
 
                 ' Only the exact values "DB" and "Local" store anything. Any other setting fetches
                 ' and parses but saves nothing.
-                If REGSettingsStorType = "DB" Then
+                If VeltanixDBUservice.REGSettingsStorType = "DB" Then
                     Try
                         ' In DB mode, rows without a ProductCode or Lang are skipped. The registry
                         ' branch has no such check.
                         If ProductCode <> "" And Lang <> "" Then
-                            Dim connectionString As String = REGSettingsDBserverConnString
+                            Dim connectionString As String = VeltanixDBUservice.REGSettingsDBserverConnString
                             Dim dbConnection As SqlClient.SqlConnection
                             Dim Command As SqlClient.SqlCommand
                             Dim Exists As Boolean
@@ -434,7 +434,7 @@ Public Class SaveVeltanixData
                                 ' The database name is bracket-quoted, with each "]" doubled, so
                                 ' "a]b" becomes "[a]]b]". ProductCode and Lang are sent as
                                 ' parameters.
-                                Dim query As String = "SELECT [ProductCode], [Lang] FROM [" & Replace(REGSettingsDBname, "]", "]]") & "].[dbo].[VeltanixData] WHERE [ProductCode] = @ProductCode AND [Lang] = @Lang;"
+                                Dim query As String = "SELECT [ProductCode], [Lang] FROM [" & Replace(VeltanixDBUservice.REGSettingsDBname, "]", "]]") & "].[dbo].[VeltanixData] WHERE [ProductCode] = @ProductCode AND [Lang] = @Lang;"
                                 Dim cmd As New SqlClient.SqlCommand(query, connection)
                                 cmd.Parameters.AddWithValue("@ProductCode", ProductCode)
                                 cmd.Parameters.AddWithValue("@Lang", Lang)
@@ -488,7 +488,7 @@ Public Class SaveVeltanixData
                                 Try
                                     ' The row is keyed on ProductCode and Lang. The timestamp is
                                     ' set by the server clock, not the service clock.
-                                    Command = New SqlClient.SqlCommand("UPDATE [" & Replace(REGSettingsDBname, "]", "]]") & "].[dbo].[VeltanixData] SET 
+                                    Command = New SqlClient.SqlCommand("UPDATE [" & Replace(VeltanixDBUservice.REGSettingsDBname, "]", "]]") & "].[dbo].[VeltanixData] SET 
                                                     [UFI_Number] = @UFI_Number,
                                                     [ProductCode] = @ProductCode,
                                                     [ProductCodeDetail] = @ProductCodeDetail,
@@ -635,7 +635,7 @@ Public Class SaveVeltanixData
                                     ' The column list puts names before titles, but parameters
                                     ' bind by name, so the order of the AddWithValue calls below
                                     ' does not need to match it.
-                                    Command = New SqlClient.SqlCommand("INSERT INTO [" & Replace(REGSettingsDBname, "]", "]]") & "].[dbo].[VeltanixData] (
+                                    Command = New SqlClient.SqlCommand("INSERT INTO [" & Replace(VeltanixDBUservice.REGSettingsDBname, "]", "]]") & "].[dbo].[VeltanixData] (
                                                  [UFI_Number]
                                                 ,[ProductCode]
                                                 ,[ProductCodeDetail]
@@ -850,7 +850,7 @@ Public Class SaveVeltanixData
                 End If
 
                 REM Save records to registry if selected
-                If REGSettingsStorType = "Local" Then
+                If VeltanixDBUservice.REGSettingsStorType = "Local" Then
                     Try
                         ' The Products key must already exist under HKCU. OpenSubKey returns
                         ' Nothing otherwise, the call throws, and the Catch below logs it.
@@ -981,7 +981,7 @@ Public Class SaveVeltanixData
             Using httpClient As New System.Net.Http.HttpClient()
                 ' The token is read from the settings on every call, so a changed key takes effect
                 ' on the next request.
-                httpClient.DefaultRequestHeaders.Authorization = New System.Net.Http.Headers.AuthenticationHeaderValue("Bearer", REGSettingsAPIKey)
+                httpClient.DefaultRequestHeaders.Authorization = New System.Net.Http.Headers.AuthenticationHeaderValue("Bearer", VeltanixDBUservice.REGSettingsAPIKey)
                 Dim completeURL As String = apiUrl & queryString
                 ' .Result blocks the service thread until the request and the body read both
                 ' finish.
@@ -1012,7 +1012,7 @@ Public Class SaveVeltanixData
                     EventLog.WriteEntry("VeltanixDBUService", result, EventLogEntryType.Warning)
                     ' The same text goes to the event log and the report, and is then returned as
                     ' if it were the body.
-                    WriteToReport("Warrning: " & result)
+                    VeltanixDBUservice.WriteToReport("Warrning: " & result)
                     Return result
                 End If
             End Using

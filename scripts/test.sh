@@ -1,0 +1,13 @@
+#!/usr/bin/env bash
+# Builds both programs, the stand-ins and the tests, and runs the tests.
+set -uo pipefail
+source "$(dirname "$0")/env.sh"
+cd "$here"
+dotnet build VeltanixDBU.slnx -nologo -v q || exit 1
+dotnet test VeltanixDBU.slnx --no-build -nologo 2>&1 | tee "$run/test.log"
+status=${PIPESTATUS[0]}
+line=$(grep -E '(Passed|Failed)!' "$run/test.log" | tail -1)
+passed=$(sed -n 's/.*Passed: *\([0-9]*\).*/\1/p' <<<"$line")
+failed=$(sed -n 's/.*Failed: *\([0-9]*\).*/\1/p' <<<"$line")
+echo "${passed:-0} passed, ${failed:-0} failed"
+exit $status
