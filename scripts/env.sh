@@ -23,3 +23,29 @@ if [ -z "${DISPLAY:-}" ]; then
         sleep 2
     fi
 fi
+
+# Waits until something listens on 127.0.0.1:$1.
+wait_port() {
+    for _ in $(seq 1 50); do
+        python3 -c "import socket,sys; socket.create_connection(('127.0.0.1', $1), 0.2)" 2>/dev/null && return 0
+        sleep 0.2
+    done
+    echo "nothing listens on port $1" >&2
+    return 1
+}
+
+# The product-label REST service stand-in: both host names lead to it, over HTTPS with a
+# self-signed certificate that Mono is told to trust.
+mkdir -p "$run/api"
+if ! [ -e "$run/api/cert.pem" ]; then
+    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=my.veltanix.net" \
+        -addext "subjectAltName=DNS:my.veltanix.net,DNS:my.veltanix.example" \
+        -keyout "$run/api/key.pem" -out "$run/api/cert.pem" 2>/dev/null
+    cert-sync --quiet --user "$run/api/cert.pem" >/dev/null
+fi
+grep -q "my.veltanix.example" /etc/hosts || echo "127.0.0.1 my.veltanix.net my.veltanix.example" >> /etc/hosts
+if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', 443), 0.2)" 2>/dev/null; then
+    python3 "$here/stubs/veltanix_api/server.py" --cert "$run/api/cert.pem" --key "$run/api/key.pem" \
+        >"$run/api/server.log" 2>&1 &
+    wait_port 443
+fi

@@ -65,6 +65,9 @@ Public Class Main
     Public Sub New()
         InitializeComponent()
         AddHandler DGV_MainTBL.CellMouseClick, AddressOf DGV_MainTBL_CellMouseClick
+        ' Mono hands every added row the row template's own cell style object, so one row's
+        ' colour would recolour them all: each added row gets a copy of its own.
+        AddHandler DGV_MainTBL.RowsAdded, Sub(sender, e) DGV_MainTBL.Rows(e.RowIndex).DefaultCellStyle = New DataGridViewCellStyle(DGV_MainTBL.RowTemplate.DefaultCellStyle)
     End Sub
 
     ''' <summary>
@@ -245,7 +248,7 @@ Public Class Main
         Try
             If ProductID <> "" And langID <> "" Then
                 For i As Integer = 0 To DGV_MainTBL.Rows.Count - 1
-                    If DGV_MainTBL.Rows(i).Cells(0).Value.ToString = ProductID AndAlso DGV_MainTBL.Rows(i).Cells(7).Value.ToString = langID Then
+                    If DGV_MainTBL.Rows(i).Cells(0).Value.ToString = ProductID AndAlso DGV_MainTBL.Rows(i).Cells(2).Value.ToString = langID Then
                         ' Keeps the row about ten rows below the top: i = 25 scrolls to row 15, i
                         ' = 3 to row 2, and i = 0 to row 0. Every match is selected in turn, so
                         ' with MultiSelect off the last match stays selected.
@@ -821,6 +824,7 @@ Public Class Main
     End Sub
 
     Private Sub MetroButton2_Click(sender As Object, e As EventArgs) Handles MBTN_UpdateAll.Click
+        ProcessAllRecords()
     End Sub
     Private Sub MBTN_Reset_Click(sender As Object, e As EventArgs)
 
@@ -904,8 +908,8 @@ Public Class Main
 
         ' Read before UpdateAllData, because the refresh rebuilds the grid and its selection.
         Dim SelProductCode As String = DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString()
-        Dim SelLangCode As String = DGV_MainTBL.SelectedRows(0).Cells(7).Value.ToString()
-        UpdateAllData(DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString, DGV_MainTBL.SelectedRows(0).Cells(7).Value.ToString)
+        Dim SelLangCode As String = DGV_MainTBL.SelectedRows(0).Cells(2).Value.ToString()
+        UpdateAllData(DGV_MainTBL.SelectedRows(0).Cells(0).Value.ToString, DGV_MainTBL.SelectedRows(0).Cells(2).Value.ToString)
 
         ' menuItem still holds the item built at right-click time. An Overwrite action logs no
         ' completion line.

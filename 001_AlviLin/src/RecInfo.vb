@@ -165,7 +165,9 @@ Public Class RecInfo
                         dataTable.Columns.Add("StorageClass")
                         dataTable.Columns.Add("Pictograms")
                         dataTable.Columns.Add("SignalWords")
-                        dataTable.Columns.Add("warnings")
+                        dataTable.Columns.Add("warnings.code")
+                        dataTable.Columns.Add("warnings.message")
+                        dataTable.Columns.Add("warnings.linkEntity")
 
                         ' Loop through the JSON data and add rows to the DataTable
                         For Each record As JObject In VeltanixPruducts
@@ -493,7 +495,7 @@ Public Class RecInfo
     Private Sub MBTN_UpdateAll_Click(sender As Object, e As EventArgs) Handles MBTN_UpdateAll.Click
         ' Close without setting DialogResult makes a modal dialog return Cancel. Callers therefore
         ' see Cancel after import but OK after Exit.
-        SaveVeltanixData.LabelModel(_productCodelValue, _lang_codeValue, _versionRemoteValue)
+        SaveVeltanixData.LabelModel(_productCodelValue, _lang_codeValue, _revisionDateValue.ToString("dd.MM.yyyy"))
         Me.Close()
     End Sub
 

@@ -57,6 +57,12 @@ Public Module TestEnv
         Next
     End Sub
 
+    ''' <summary>Empties the registry's product store.</summary>
+    Public Sub ClearProducts()
+        Registry.CurrentUser.DeleteSubKeyTree(Root & "\Products", False)
+        Registry.CurrentUser.CreateSubKey(Root & "\Products").Close()
+    End Sub
+
     Public ReadOnly Property DbConnString As String
         Get
             Return "Server=127.0.0.1," & If(Environment.GetEnvironmentVariable("TDS_PORT"), "1433") & ";Database=VeltanixTest;User Id=sa;Password=test-pass"
