@@ -49,3 +49,14 @@ if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', 443), 0.2
         >"$run/api/server.log" 2>&1 &
     wait_port 443
 fi
+
+# The SQL Server stand-in on 127.0.0.1:${TDS_PORT:-1433}, one SQLite file per database, each
+# created with the VeltanixData schema.
+tds_dir="${TDS_DIR:-$run/tds}"
+mkdir -p "$tds_dir"
+if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', ${TDS_PORT:-1433}), 0.2)" 2>/dev/null; then
+    python3 "$here/stubs/tds_server/server.py" --port "${TDS_PORT:-1433}" --dir "$tds_dir" \
+        --schema "$here/001_AlviLin/src/VeltanixData.sql" \
+        $(for db in ${TDS_DATABASES:-VeltanixDBU}; do echo --database "$db"; done) >"$tds_dir/server.log" 2>&1 &
+    wait_port "${TDS_PORT:-1433}"
+fi

@@ -1,34 +1,80 @@
 Imports System.Reflection
 Imports AlviLin
 
-''' <summary>AlviLin jobs 2 to 8 on Local storage, through the main form's own buttons and menu.</summary>
-Public Class MainTests
+''' <summary>
+''' The main form as the application framework makes it, on one storage type, and what a user's
+''' mouse does on its grid.
+''' </summary>
+Public MustInherit Class MainFormTest
 
-    Private ReadOnly main As Main
+    Protected ReadOnly main As Main
 
-    Public Sub New()
+    Protected Sub New(storType As String)
         TestEnv.Init()
         TestEnv.ClearProducts()
-        Main.REGSettingsStorType = "Local"
-        Main.REGSettingsAPIKey = "test-api-key"
+        AlviLin.My.MyProject.Forms.Main = Nothing
         main = AlviLin.My.MyProject.Forms.Main
         main.Show()
+        Main.REGSettingsStorType = storType
+        Main.REGSettingsAPIKey = "test-api-key"
         main.MCB_Done.Checked = True
         main.MCB_Update.Checked = True
         main.MCB_Import.Checked = True
     End Sub
 
-    Private Function Rows() As List(Of DataGridViewRow)
+    Protected Function Rows() As List(Of DataGridViewRow)
         Return main.DGV_MainTBL.Rows.Cast(Of DataGridViewRow).ToList()
     End Function
 
-    Private Function Listed() As List(Of String)
+    Protected Function Listed() As List(Of String)
         Return Rows().Select(Function(r) r.Cells(0).Value.ToString() & "/" & r.Cells(2).Value.ToString()).ToList()
     End Function
 
-    Private Function RowOf(code As String, lang As String) As DataGridViewRow
+    Protected Function RowOf(code As String, lang As String) As DataGridViewRow
         Return Rows().Single(Function(r) r.Cells(0).Value.ToString() = code AndAlso r.Cells(2).Value.ToString() = lang)
     End Function
+
+    ''' <summary>What a user's mouse does: the grid raises its own mouse events.</summary>
+    Protected Sub GridMouse(method As String, column As Integer, row As Integer, button As MouseButtons)
+        Dim args As New DataGridViewCellMouseEventArgs(column, row, 5, 5, New MouseEventArgs(button, 1, 5, 5, 0))
+        GetType(DataGridView).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.DGV_MainTBL, {args})
+    End Sub
+
+    ''' <summary>Selects the row, right-clicks it and clicks the menu item with that text.</summary>
+    Protected Sub Choose(row As DataGridViewRow, item As String)
+        row.Selected = True
+        GridMouse("OnCellMouseClick", 0, row.Index, MouseButtons.Right)
+        Dim menuItem = main.DGV_MainTBL.ContextMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = item)
+        main.DGV_MainTBL.ContextMenuStrip.Close()
+        menuItem.PerformClick()
+    End Sub
+
+    ''' <summary>Clicks the progress dialog's Cancel once it has counted the given number of rows.</summary>
+    Protected Function ProcessAll(button As Button, Optional cancelAfter As Integer = -1) As List(Of String)
+        Dim progress As New List(Of String)
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 10}
+        AddHandler timer.Tick,
+            Sub()
+                Dim dialog = Application.OpenForms.OfType(Of AutoUpdateDialog).FirstOrDefault()
+                If dialog Is Nothing Then Return
+                If progress.LastOrDefault() <> dialog.MLBL_Progress.Text Then progress.Add(dialog.MLBL_Progress.Text)
+                If cancelAfter >= 0 AndAlso dialog.PB_Progress.Value >= cancelAfter Then dialog.MBTN_Cancel.PerformClick()
+            End Sub
+        timer.Start()
+        button.PerformClick()
+        timer.Dispose()
+        Return progress
+    End Function
+
+End Class
+
+''' <summary>AlviLin jobs 2 to 8 on Local storage, through the main form's own buttons and menu.</summary>
+Public Class MainTests
+    Inherits MainFormTest
+
+    Public Sub New()
+        MyBase.New("Local")
+    End Sub
 
     ''' <summary>A stored label as SaveVeltanixData leaves it: Version is the revision date.</summary>
     Private Shared Sub Store(code As String, lang As String, version As String)
@@ -38,21 +84,6 @@ Public Class MainTests
             key.SetValue("Lang", lang)
             key.SetValue("timestamp", "2024-12-01 10:00:00")
         End Using
-    End Sub
-
-    ''' <summary>What a user's mouse does: the grid raises its own mouse events.</summary>
-    Private Sub GridMouse(method As String, column As Integer, row As Integer, button As MouseButtons)
-        Dim args As New DataGridViewCellMouseEventArgs(column, row, 5, 5, New MouseEventArgs(button, 1, 5, 5, 0))
-        GetType(DataGridView).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.DGV_MainTBL, {args})
-    End Sub
-
-    ''' <summary>Selects the row, right-clicks it and clicks the menu item with that text.</summary>
-    Private Sub Choose(row As DataGridViewRow, item As String)
-        row.Selected = True
-        GridMouse("OnCellMouseClick", 0, row.Index, MouseButtons.Right)
-        Dim menuItem = main.DGV_MainTBL.ContextMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = item)
-        main.DGV_MainTBL.ContextMenuStrip.Close()
-        menuItem.PerformClick()
     End Sub
 
     Private Shared Function StoredValue(code As String, lang As String, name As String) As Object
@@ -162,23 +193,6 @@ Public Class MainTests
         main.MBTN_UpdateData.PerformClick()
         Assert.Equal(Color.Honeydew, RowOf("33300001", "en").DefaultCellStyle.BackColor)
     End Sub
-
-    ''' <summary>Clicks the progress dialog's Cancel once it has counted the given number of rows.</summary>
-    Private Function ProcessAll(button As Button, Optional cancelAfter As Integer = -1) As List(Of String)
-        Dim progress As New List(Of String)
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 10}
-        AddHandler timer.Tick,
-            Sub()
-                Dim dialog = Application.OpenForms.OfType(Of AutoUpdateDialog).FirstOrDefault()
-                If dialog Is Nothing Then Return
-                If progress.LastOrDefault() <> dialog.MLBL_Progress.Text Then progress.Add(dialog.MLBL_Progress.Text)
-                If cancelAfter >= 0 AndAlso dialog.PB_Progress.Value >= cancelAfter Then dialog.MBTN_Cancel.PerformClick()
-            End Sub
-        timer.Start()
-        button.PerformClick()
-        timer.Dispose()
-        Return progress
-    End Function
 
     <Fact>
     Public Sub GetAllStoresEveryListedRow()

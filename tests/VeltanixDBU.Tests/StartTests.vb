@@ -7,6 +7,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub MainFormLoadsSettingsFromRegistry()
+        AlviLin.My.MyProject.Forms.Main = Nothing
         Dim main = AlviLin.My.MyProject.Forms.Main
         main.Show()
         TestEnv.Pump(200)

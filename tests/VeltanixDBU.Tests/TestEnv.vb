@@ -70,21 +70,20 @@ Public Module TestEnv
     End Property
 
     ''' <summary>
-    ''' Runs an action on this thread while a timer on the same thread hands each newly opened
-    ''' form to answer (a message box when it is not one of the program's forms); answer closes or
-    ''' works the form. Returns the captions and texts of the message boxes that were closed.
+    ''' Runs an action on this thread while a timer on the same thread watches the modal forms it
+    ''' opens: each message box is noted and closed; a form of the program is handed to answer on
+    ''' every tick until answer closes it (without answer it is closed). Returns the message boxes'
+    ''' captions and texts.
     ''' </summary>
     Public Function WithDialogs(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
-        Dim handled As New HashSet(Of Form)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 150}
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If handled.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
-                    handled.Add(f)
+                    If Not f.Visible OrElse Not f.Modal Then Continue For
                     If f.GetType().Assembly Is GetType(Form).Assembly Then
-                        seen.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & MessageText(f))
+                        seen.Add(f.Text & ": " & MessageText(f))
                         f.Close()
                     ElseIf answer IsNot Nothing Then
                         answer(f)
@@ -107,6 +106,21 @@ Public Module TestEnv
     Private Function MessageText(f As Form) As String
         Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Return If(field Is Nothing, "", " " & CStr(field.GetValue(f)))
+    End Function
+
+    ''' <summary>Runs one statement, with @p0, @p1 … for the values, on the tests' own database of the SQL Server stand-in.</summary>
+    Public Function Sql(statement As String, ParamArray values As Object()) As DataTable
+        Dim table As New DataTable
+        Using connection As New SqlClient.SqlConnection(DbConnString)
+            connection.Open()
+            Using command As New SqlClient.SqlCommand(statement, connection)
+                For i = 0 To values.Length - 1
+                    command.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                table.Load(command.ExecuteReader())
+            End Using
+        End Using
+        Return table
     End Function
 
     ''' <summary>Lets the forms process their messages for a while.</summary>
