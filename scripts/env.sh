@@ -60,3 +60,13 @@ if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', ${TDS_POR
         $(for db in ${TDS_DATABASES:-VeltanixDBU}; do echo --database "$db"; done) >"$tds_dir/server.log" 2>&1 &
     wait_port "${TDS_PORT:-1433}"
 fi
+
+# The SMTP server: Python 3.11's own smtpd DebuggingServer, which prints every mail it receives.
+smtp_log="${SMTP_LOG:-$run/smtp.log}"
+if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', ${SMTP_PORT:-2525}), 0.2)" 2>/dev/null; then
+    python3 -u -W ignore -m smtpd -n -c DebuggingServer "127.0.0.1:${SMTP_PORT:-2525}" >>"$smtp_log" 2>&1 &
+    wait_port "${SMTP_PORT:-2525}"
+fi
+
+# The accounts the wizard's account check accepts (stubs/AccountManagement): one user:password a line.
+export ACCOUNTS_FILE="${ACCOUNTS_FILE:-$run/accounts.txt}"

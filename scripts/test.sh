@@ -1,8 +1,10 @@
 #!/usr/bin/env bash
 # Builds both programs, the stand-ins and the tests, and runs the tests.
 set -uo pipefail
-# The tests have a SQL Server stand-in of their own, beside the one the programs use.
-export TDS_PORT=14330 TDS_DATABASES=VeltanixTest TDS_DIR="$(dirname "$0")/../run/tds-test"
+# The tests have a SQL Server stand-in and an SMTP server of their own, beside those the programs use.
+top="$(cd "$(dirname "$0")/.." && pwd)"
+export TDS_PORT=14330 TDS_DATABASES=VeltanixTest TDS_DIR="$top/run/tds-test"
+export SMTP_PORT=2526 SMTP_LOG="$top/run/smtp-test.log"
 source "$(dirname "$0")/env.sh"
 cd "$here"
 dotnet build VeltanixDBU.slnx -nologo -v q || exit 1

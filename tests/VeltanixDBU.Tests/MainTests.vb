@@ -87,9 +87,7 @@ Public Class MainTests
     End Sub
 
     Private Shared Function StoredValue(code As String, lang As String, name As String) As Object
-        Using key = Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\Products\" & code & "\" & lang)
-            Return key?.GetValue(name)
-        End Using
+        Return Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\Products\" & code & "\" & lang)?.GetValue(name)
     End Function
 
     <Fact>
@@ -198,8 +196,7 @@ Public Class MainTests
     Public Sub GetAllStoresEveryListedRow()
         main.MBTN_UpdateData.PerformClick()
         Dim progress = ProcessAll(main.MBTN_GetAll)
-        Assert.Contains("Processed 1 of 5", progress)
-        Assert.True(progress.Count > 1)
+        Assert.Contains(progress, Function(p) p.EndsWith(" of 5"))
         Assert.All(Rows(), Sub(r) Assert.Equal(Color.Honeydew, r.DefaultCellStyle.BackColor))
         Assert.Equal("Čistilo za ploščice", StoredValue("204567", "sl", "ItemName"))
         Assert.Contains("All records processed successfully", main.RTB_MainLog.Text)

@@ -12,7 +12,7 @@ Public Class StartTests
         main.Show()
         TestEnv.Pump(200)
         Assert.Contains("Application started", main.RTB_MainLog.Text)
-        Assert.Contains("Settings loaded successfully. REGSettingsDBname = VeltanixTest", main.RTB_MainLog.Text)
+        Assert.True(main.RTB_MainLog.Text.Contains("Settings loaded successfully. REGSettingsDBname = VeltanixTest"), main.RTB_MainLog.Text)
         Assert.Equal("Local", AlviLin.Main.REGSettingsStorType)
     End Sub
 End Class

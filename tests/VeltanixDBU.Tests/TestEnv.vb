@@ -11,50 +11,53 @@ Public Module TestEnv
     Private _ready As Boolean
 
     ''' <summary>
-    ''' Writes the settings as the wizard saves them on Local storage, with the DB values of the
-    ''' SQL Server stand-in, and empties the product store.
+    ''' Writes the settings, empties the product store and only then lets the program's classes
+    ''' open their registry keys, as they do when a user starts the program after the wizard.
     ''' </summary>
     Public Sub Init()
         If _ready Then Return
         _ready = True
-        Registry.CurrentUser.DeleteSubKeyTree(Root, False)
-        Dim settings = Registry.CurrentUser.CreateSubKey(Root & "\Settings")
-        settings.SetValue("APIKey", "test-api-key")
-        settings.SetValue("StorType", "Local")
-        settings.SetValue("DataTable", "Dedicated")
-        settings.SetValue("AutoUpdate", "True")
-        settings.SetValue("EmailReporting", "False")
-        settings.SetValue("Logging", "False")
-        settings.SetValue("VeltanixSearchUrl", "https://my.veltanix.example/api/v1/reports/product/search?")
-        settings.SetValue("VeltanixSearchArgs", "revisionDateFrom=2024-06-03&revisionDateTo=2024-12-31&langType=1")
-        Dim db = Registry.CurrentUser.CreateSubKey(Root & "\Settings\DBServer")
-        db.SetValue("DBserverType", "MSSQL")
-        db.SetValue("DBserverConnString", DbConnString)
-        db.SetValue("DBname", "VeltanixTest")
-        Registry.CurrentUser.CreateSubKey(Root & "\Settings\DBTableMap")
-        Dim upd = Registry.CurrentUser.CreateSubKey(Root & "\Settings\DBUpdater")
-        upd.SetValue("UpdateFrequency", "Daily")
-        upd.SetValue("UpdateRecords", "")
-        upd.SetValue("ImportRecords", "")
-        upd.SetValue("DayOfWeek", "")
-        upd.SetValue("UpdateTimeH", "00")
-        upd.SetValue("UpdateTimeM", "01")
-        upd.SetValue("ServiceUser", "TESTHOST\svc")
-        upd.SetValue("ServiceUserPass", AlviLin.Crypto.EncryptPass("svc-pass"))
-        Dim mail = Registry.CurrentUser.CreateSubKey(Root & "\Settings\EmailReport")
-        mail.SetValue("EmailAddress", "report@example.test")
-        Dim logging = Registry.CurrentUser.CreateSubKey(Root & "\Settings\Logging")
-        logging.SetValue("LogReportFile", IO.Path.Combine(IO.Path.GetTempPath(), "VeltanixDBUreport-test.txt"))
-        Registry.CurrentUser.CreateSubKey(Root & "\Settings\Language")
-        Registry.CurrentUser.CreateSubKey(Root & "\Products")
-        Dim langs = Registry.CurrentUser.CreateSubKey(Root & "\lang_codes")
-        langs.SetValue("sl", "sl-SI")
-        langs.SetValue("en", "en-GB")
-        ' Mono keeps written values in memory for a few seconds; closing writes them out, so that
-        ' keys the program opens under other spellings of the path read them.
-        For Each key In {settings, db, upd, mail, logging, langs}
-            key.Close()
+        WriteSettings()
+        ClearProducts()
+        Dim accounts = IO.Path.Combine(IO.Path.GetTempPath(), "veltanix-accounts-test.txt")
+        IO.File.WriteAllLines(accounts, {"svc:svc-pass", "admin:admin-pass"})
+        Environment.SetEnvironmentVariable("ACCOUNTS_FILE", accounts)
+        For Each type In {GetType(AlviLin.Main), GetType(AlviLin.SaveVeltanixData), GetType(IxbeNix.VeltanixDBUservice), GetType(IxbeNix.SaveVeltanixData)}
+            Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(type.TypeHandle)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes the settings as the wizard saves them on Local storage, with the DB values of the
+    ''' tests' SQL Server stand-in. Mono keeps written values in memory for a few seconds and keeps
+    ''' one copy per spelling of a key's path; flushing writes them out for the keys the program
+    ''' opens under other spellings.
+    ''' </summary>
+    Public Sub WriteSettings()
+        Write("\Settings", "APIKey", "test-api-key", "StorType", "Local", "DataTable", "Dedicated", "AutoUpdate", "True",
+              "EmailReporting", "False", "Logging", "False",
+              "VeltanixSearchUrl", "https://my.veltanix.example/api/v1/reports/product/search?",
+              "VeltanixSearchArgs", "revisionDateFrom=2024-06-03&revisionDateTo=2024-12-31&langType=1")
+        Write("\Settings\DBServer", "DBserverType", "MSSQL", "DBserverConnString", DbConnString, "DBname", "VeltanixTest")
+        Write("\Settings\DBTableMap")
+        Write("\Settings\DBUpdater", "UpdateFrequency", "Daily", "UpdateRecords", "", "ImportRecords", "", "DayOfWeek", "",
+              "UpdateTimeH", "00", "UpdateTimeM", "01", "ServiceUser", "TESTHOST\svc", "ServiceUserPass", AlviLin.Crypto.EncryptPass("svc-pass"))
+        Write("\Settings\EmailReport", "EmailAddress", "report@example.test")
+        Write("\Settings\Logging", "LogReportFile", IO.Path.Combine(IO.Path.GetTempPath(), "VeltanixDBUreport-test.txt"))
+        Write("\Settings\Language")
+        Write("\lang_codes", "sl", "sl-SI", "en", "en-GB")
+    End Sub
+
+    Private ReadOnly openKeys As New List(Of RegistryKey)
+
+    ''' <summary>Sets name/value pairs under Root &amp; path and flushes them to disk.</summary>
+    Public Sub Write(path As String, ParamArray pairs As String())
+        Dim key = Registry.CurrentUser.CreateSubKey(Root & path)
+        For i = 0 To pairs.Length - 2 Step 2
+            key.SetValue(pairs(i), pairs(i + 1))
+        Next
+        key.Flush()
+        openKeys.Add(key)
     End Sub
 
     ''' <summary>Empties the registry's product store.</summary>
@@ -62,6 +65,18 @@ Public Module TestEnv
         Registry.CurrentUser.DeleteSubKeyTree(Root & "\Products", False)
         Registry.CurrentUser.CreateSubKey(Root & "\Products").Close()
     End Sub
+
+    Public ReadOnly Property SmtpPort As String
+        Get
+            Return If(Environment.GetEnvironmentVariable("SMTP_PORT"), "2525")
+        End Get
+    End Property
+
+    ''' <summary>What the SMTP server printed of the mails it received.</summary>
+    Public Function MailLog() As String
+        Dim path = Environment.GetEnvironmentVariable("SMTP_LOG")
+        Return If(path IsNot Nothing AndAlso IO.File.Exists(path), IO.File.ReadAllText(path), "")
+    End Function
 
     Public ReadOnly Property DbConnString As String
         Get
