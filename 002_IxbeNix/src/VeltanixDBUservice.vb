@@ -140,13 +140,12 @@ Public Class VeltanixDBUservice
     End Sub
 
     ''' <summary>
-    ''' The parentheses keep firstStart as an override here too. DayOfWeek must be stored as a
-    ''' number from 0 (Sunday) to 6 (Saturday). A day name cannot be converted for the late-bound
-    ''' comparison and throws on the timer thread.
+    ''' The parentheses keep firstStart as an override here too. DayOfWeek holds the day's name as
+    ''' the wizard stores it ("Monday" ...), compared with the name of the current day.
     ''' </summary>
     Private Sub UpdateDataWeekly(ByVal currentTime As DateTime)
         ' Check if the scheduled day and time have been reached
-        If (currentTime.DayOfWeek = LocalRegSettingsDBUpdater.GetValue("DayOfWeek") AndAlso
+        If (currentTime.DayOfWeek.ToString() = LocalRegSettingsDBUpdater.GetValue("DayOfWeek") AndAlso
                   currentTime.Hour = LocalRegSettingsDBUpdater.GetValue("UpdateTimeH") AndAlso
                   currentTime.Minute = LocalRegSettingsDBUpdater.GetValue("UpdateTimeM")) OrElse firstStart Then
 

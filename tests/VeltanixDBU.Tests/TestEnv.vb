@@ -50,14 +50,20 @@ Public Module TestEnv
 
     Private ReadOnly openKeys As New List(Of RegistryKey)
 
-    ''' <summary>Sets name/value pairs under Root &amp; path and flushes them to disk.</summary>
+    ''' <summary>
+    ''' Sets name/value pairs under Root &amp; path, spelt with and without the trailing "\" that
+    ''' the program's long-lived keys use, and flushes them to disk. The keys stay open: under
+    ''' Mono, closing one would mark the program's keys on the same path deleted.
+    ''' </summary>
     Public Sub Write(path As String, ParamArray pairs As String())
-        Dim key = Registry.CurrentUser.CreateSubKey(Root & path)
-        For i = 0 To pairs.Length - 2 Step 2
-            key.SetValue(pairs(i), pairs(i + 1))
+        For Each spelling In {Root & path, Root & path & "\"}
+            Dim key = Registry.CurrentUser.CreateSubKey(spelling)
+            For i = 0 To pairs.Length - 2 Step 2
+                key.SetValue(pairs(i), pairs(i + 1))
+            Next
+            key.Flush()
+            openKeys.Add(key)
         Next
-        key.Flush()
-        openKeys.Add(key)
     End Sub
 
     ''' <summary>Empties the registry's product store.</summary>
@@ -136,6 +142,13 @@ Public Module TestEnv
             End Using
         End Using
         Return table
+    End Function
+
+    ''' <summary>The messages of the event log's Application entries, oldest first.</summary>
+    Public Function EventLogMessages() As List(Of String)
+        Using log As New EventLog("Application")
+            Return log.Entries.Cast(Of EventLogEntry).Select(Function(e) e.Message).ToList()
+        End Using
     End Function
 
     ''' <summary>Lets the forms process their messages for a while.</summary>
