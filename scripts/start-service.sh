@@ -5,5 +5,7 @@ set -euo pipefail
 source "$(dirname "$0")/env.sh"
 cd "$here"
 [ -e bin/IxbeNix.exe ] || dotnet build VeltanixDBU.slnx -nologo -v q
+rm -f "$run/ixbenix.lock"
 mono-service -l:"$run/ixbenix.lock" -d:"$here/bin" "$here/bin/IxbeNix.exe"
+for _ in $(seq 1 50); do [ -s "$run/ixbenix.lock" ] && break; sleep 0.2; done
 echo "IxbeNix started (pid $(cat "$run/ixbenix.lock")); event log: $run/eventlog"

@@ -21,10 +21,9 @@ Public Class SaveVeltanixData
     ''' <summary>
     ''' This key is opened once, read-only, when the type is first used, and stays open afterwards.
     ''' It is Nothing when the key does not exist, and in that case GetLangCode returns "sl" for
-    ''' every language. The path ends in "\" like Main's keys: under Mono, closing any other key
-    ''' opened on the same path (RecInfo's, the wizard's) marks this one deleted.
+    ''' every language.
     ''' </summary>
-    Private Shared ReadOnly REG_Lang_codes As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\lang_codes\")
+    Private Shared ReadOnly REG_Lang_codes As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\lang_codes")
     ''' <summary>
     ''' The query string is appended directly to this address, so the address must not carry a query
     ''' of its own.
