@@ -70,3 +70,8 @@ fi
 
 # The accounts the wizard's account check accepts (stubs/AccountManagement): one user:password a line.
 export ACCOUNTS_FILE="${ACCOUNTS_FILE:-$run/accounts.txt}"
+
+# The service manager stand-in (stubs/ServiceManager) keeps installed services here, and its sc.exe
+# (stubs/sc) is on the PATH.
+export SERVICES_DIR="${SERVICES_DIR:-$run/services}"
+export PATH="$here/stubs/sc:$PATH"

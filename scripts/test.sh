@@ -4,7 +4,7 @@ set -uo pipefail
 # The tests have a SQL Server stand-in and an SMTP server of their own, beside those the programs use.
 top="$(cd "$(dirname "$0")/.." && pwd)"
 export TDS_PORT=14330 TDS_DATABASES=VeltanixTest TDS_DIR="$top/run/tds-test"
-export SMTP_PORT=2526 SMTP_LOG="$top/run/smtp-test.log"
+export SMTP_PORT=2526 SMTP_LOG="$top/run/smtp-test.log" SERVICES_DIR="$top/run/services-test"
 source "$(dirname "$0")/env.sh"
 cd "$here"
 dotnet build VeltanixDBU.slnx -nologo -v q || exit 1

@@ -14,7 +14,7 @@ Public Class ServiceSetupDialog
     Private Sub ServiceSetupDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             MTB_ServiceUser.Text = CStr(REGStore.GetValue("ServiceUser"))
-            MTB_ServiceUserPass.Text = CStr(REGStore.GetValue("ServiceUserPass"))
+            MTB_ServiceUserPass.Text = Crypto.DecryptPass(CStr(REGStore.GetValue("ServiceUserPass")))
             flagReg = True
         Catch ignore As Exception
             Inform(Color.OrangeRed, "Cannot find service user data in settings.")
@@ -163,7 +163,7 @@ Public Class ServiceSetupDialog
                 If Not String.IsNullOrWhiteSpace(MTB_ServiceUserPass.Text) Then
                     Try
                         REGStore.SetValue("ServiceUser", MTB_ServiceUser.Text)
-                        REGStore.SetValue("ServiceUserPass", MTB_ServiceUserPass.Text)
+                        REGStore.SetValue("ServiceUserPass", Crypto.EncryptPass(MTB_ServiceUserPass.Text))
                         Inform(Color.DarkGreen, "Settings saved.")
                     Catch ex As Exception
                         Inform(Color.Red, "Error saving settings: " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace)
