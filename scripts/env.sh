@@ -38,7 +38,8 @@ wait_port() {
 # self-signed certificate that Mono is told to trust.
 mkdir -p "$run/api"
 if ! [ -e "$run/api/cert.pem" ]; then
-    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=my.veltanix.net" \
+    # Mono finds a trusted certificate by its subject: each one made here gets a subject of its own.
+    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=my.veltanix.net/O=Veltanix stand-in $(date +%s%N)" \
         -addext "subjectAltName=DNS:my.veltanix.net,DNS:my.veltanix.example" \
         -keyout "$run/api/key.pem" -out "$run/api/cert.pem" 2>/dev/null
     cert-sync --quiet --user "$run/api/cert.pem" >/dev/null

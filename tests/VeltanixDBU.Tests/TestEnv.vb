@@ -22,6 +22,7 @@ Public Module TestEnv
         Dim accounts = IO.Path.Combine(IO.Path.GetTempPath(), "veltanix-accounts-test.txt")
         IO.File.WriteAllLines(accounts, {"svc:svc-pass", "admin:admin-pass"})
         Environment.SetEnvironmentVariable("ACCOUNTS_FILE", accounts)
+        strayBoxCloser = New Timer(AddressOf CloseStrayBoxes, Nothing, 2000, 2000)
         For Each type In {GetType(AlviLin.Main), GetType(AlviLin.SaveVeltanixData), GetType(IxbeNix.VeltanixDBUservice), GetType(IxbeNix.SaveVeltanixData)}
             Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(type.TypeHandle)
         Next
@@ -49,6 +50,22 @@ Public Module TestEnv
     End Sub
 
     Private ReadOnly openKeys As New List(Of RegistryKey)
+    Private strayBoxCloser As Timer
+    Private ReadOnly boxesSeen As New Dictionary(Of Form, Date)
+
+    ''' <summary>
+    ''' A message box that no test answers would block the run: one left open for 20 seconds is
+    ''' closed, and the test that opened it fails on what follows.
+    ''' </summary>
+    Private Sub CloseStrayBoxes(state As Object)
+        SyncLock boxesSeen
+            For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                If f.GetType().Assembly IsNot GetType(Form).Assembly OrElse Not f.Modal Then Continue For
+                If Not boxesSeen.ContainsKey(f) Then boxesSeen(f) = Date.Now
+                If Date.Now - boxesSeen(f) > TimeSpan.FromSeconds(20) Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+            Next
+        End SyncLock
+    End Sub
 
     ''' <summary>
     ''' Sets name/value pairs under Root &amp; path, spelt with and without the trailing "\" that
