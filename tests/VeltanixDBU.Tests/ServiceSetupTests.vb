@@ -16,7 +16,15 @@ Public Class ServiceSetupTests
     ''' <summary>Stops and removes what a test installed.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim lock = IO.Path.Combine(services, "VeltanixDBUservice.lock")
-        If IO.File.Exists(lock) Then Process.Start("kill", "-TERM " & IO.File.ReadAllText(lock).Trim()).WaitForExit()
+        If IO.File.Exists(lock) Then
+            Dim pid = IO.File.ReadAllText(lock).Trim()
+            Process.Start("kill", "-TERM " & pid).WaitForExit()
+            Dim until = Date.Now.AddSeconds(15)
+            While IO.Directory.Exists("/proc/" & pid) AndAlso Date.Now < until
+                Threading.Thread.Sleep(200)
+            End While
+            IO.File.Delete(lock)
+        End If
         If IO.File.Exists(record) Then IO.File.Delete(record)
         dialogs.ForEach(Sub(d) d.Dispose())
         TestEnv.WriteSettings()
@@ -93,12 +101,12 @@ Public Class ServiceSetupTests
         dialog.MBTN_RunService.PerformClick()
         Assert.Contains("Service VeltanixDBUservice started successfully.", dialog.RTB.Text)
         Assert.Equal("Service is running.", dialog.MLBL_RunStatus.Text)
-        Assert.Contains(TestEnv.EventLogMessages().Skip(before), Function(m) m.StartsWith("Starting VeltanixDBUService..."))
+        Assert.True(TestEnv.WaitForEventLog(before, "Starting VeltanixDBUService..."))
         Assert.Contains("SC CHECK: Service VeltanixDBUservice is installed and running.", Open().RTB.Text)
         dialog.MBTN_RunService.PerformClick()
         Assert.Contains("Service stopped successfully!", dialog.RTB.Text)
         Assert.DoesNotContain("Error stopping service", dialog.RTB.Text)
-        Assert.Contains("Stopping VeltanixDBUservice ...", TestEnv.EventLogMessages().Skip(before))
+        Assert.True(TestEnv.WaitForEventLog(before, "Stopping VeltanixDBUservice ..."))
         Assert.Contains("SC CHECK: Service VeltanixDBUservice is installed but it's NOT running.", Open().RTB.Text)
     End Sub
 

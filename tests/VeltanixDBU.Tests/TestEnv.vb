@@ -163,9 +163,27 @@ Public Module TestEnv
 
     ''' <summary>The messages of the event log's Application entries, oldest first.</summary>
     Public Function EventLogMessages() As List(Of String)
-        Using log As New EventLog("Application")
-            Return log.Entries.Cast(Of EventLogEntry).Select(Function(e) e.Message).ToList()
-        End Using
+        ' Another process (a started service) may be writing an entry right now: read again.
+        For attempt = 1 To 20
+            Try
+                Using log As New EventLog("Application")
+                    Return log.Entries.Cast(Of EventLogEntry).Select(Function(e) e.Message).ToList()
+                End Using
+            Catch ex As Exception When attempt < 20
+                Thread.Sleep(100)
+            End Try
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Waits up to 20 s for an entry after the first skip ones that starts with text.</summary>
+    Public Function WaitForEventLog(skip As Integer, text As String) As Boolean
+        Dim until = Date.Now.AddSeconds(20)
+        Do
+            If EventLogMessages().Skip(skip).Any(Function(m) m.StartsWith(text)) Then Return True
+            Thread.Sleep(200)
+        Loop While Date.Now < until
+        Return False
     End Function
 
     ''' <summary>Lets the forms process their messages for a while.</summary>
