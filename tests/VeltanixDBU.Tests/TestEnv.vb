@@ -163,6 +163,8 @@ Public Module TestEnv
 
     ''' <summary>The messages of the event log's Application entries, oldest first.</summary>
     Public Function EventLogMessages() As List(Of String)
+        ' The log comes into being with its first entry.
+        If Not EventLog.Exists("Application") Then Return New List(Of String)
         ' Another process (a started service) may be writing an entry right now: read again.
         For attempt = 1 To 20
             Try
