@@ -24,10 +24,15 @@ if [ -z "${DISPLAY:-}" ]; then
     fi
 fi
 
+# Whether something listens on 127.0.0.1:$1.
+listening() {
+    python3 -c "import socket; socket.create_connection(('127.0.0.1', $1), 0.2)" 2>/dev/null
+}
+
 # Waits until something listens on 127.0.0.1:$1.
 wait_port() {
     for _ in $(seq 1 50); do
-        python3 -c "import socket,sys; socket.create_connection(('127.0.0.1', $1), 0.2)" 2>/dev/null && return 0
+        listening "$1" && return 0
         sleep 0.2
     done
     echo "nothing listens on port $1" >&2
@@ -45,7 +50,7 @@ if ! [ -e "$run/api/cert.pem" ]; then
     cert-sync --quiet --user "$run/api/cert.pem" >/dev/null
 fi
 grep -q "my.veltanix.example" /etc/hosts || echo "127.0.0.1 my.veltanix.net my.veltanix.example" >> /etc/hosts
-if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', 443), 0.2)" 2>/dev/null; then
+if ! listening 443; then
     python3 "$here/stubs/veltanix_api/server.py" --cert "$run/api/cert.pem" --key "$run/api/key.pem" \
         >"$run/api/server.log" 2>&1 &
     wait_port 443
@@ -55,7 +60,7 @@ fi
 # created with the VeltanixData schema.
 tds_dir="${TDS_DIR:-$run/tds}"
 mkdir -p "$tds_dir"
-if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', ${TDS_PORT:-1433}), 0.2)" 2>/dev/null; then
+if ! listening "${TDS_PORT:-1433}"; then
     python3 "$here/stubs/tds_server/server.py" --port "${TDS_PORT:-1433}" --dir "$tds_dir" \
         --schema "$here/001_AlviLin/src/VeltanixData.sql" \
         $(for db in ${TDS_DATABASES:-VeltanixDBU}; do echo --database "$db"; done) >"$tds_dir/server.log" 2>&1 &
@@ -64,7 +69,7 @@ fi
 
 # The SMTP server: Python 3.11's own smtpd DebuggingServer, which prints every mail it receives.
 smtp_log="${SMTP_LOG:-$run/smtp.log}"
-if ! python3 -c "import socket; socket.create_connection(('127.0.0.1', ${SMTP_PORT:-2525}), 0.2)" 2>/dev/null; then
+if ! listening "${SMTP_PORT:-2525}"; then
     python3 -u -W ignore -m smtpd -n -c DebuggingServer "127.0.0.1:${SMTP_PORT:-2525}" >>"$smtp_log" 2>&1 &
     wait_port "${SMTP_PORT:-2525}"
 fi

@@ -13,7 +13,6 @@ Namespace System.ServiceProcess
     End Enum
 
     Public Enum ServiceAccount
-        LocalSystem = 2
         User = 3
     End Enum
 
@@ -59,7 +58,7 @@ Namespace System.ServiceProcess
         ''' <summary>Records the service: its executable is the context's "assemblypath".</summary>
         Public Overrides Sub Install(stateSaver As IDictionary)
             If File.Exists(RecordOf(ServiceName)) Then Throw New InvalidOperationException("The specified service already exists: " & ServiceName)
-            Dim account = If(Parent?.Installers.OfType(Of ServiceProcessInstaller)().FirstOrDefault(), New ServiceProcessInstaller With {.Account = ServiceAccount.LocalSystem})
+            Dim account = Parent.Installers.OfType(Of ServiceProcessInstaller)().First()
             Directory.CreateDirectory(Folder)
             File.WriteAllLines(RecordOf(ServiceName), {
                 "DisplayName=" & DisplayName,

@@ -20,8 +20,7 @@ SQL_BATCH, RPC, TABULAR, ATTENTION, LOGIN7, PRELOGIN = 0x01, 0x03, 0x04, 0x06, 0
 COLMETADATA, ROW, ERROR, LOGINACK, ENVCHANGE, DONE, DONEPROC, RETURNSTATUS = 0x81, 0xD1, 0xAA, 0xAD, 0xE3, 0xFD, 0xFE, 0x79
 DONE_MORE, DONE_ERROR, DONE_COUNT, DONE_ATTN = 0x01, 0x02, 0x10, 0x20
 # Data types
-INTN, BITN, FLTN, DATETIMN, NVARCHAR, NCHAR, BIGVARCHR, BIGCHAR, BIGVARBIN = 0x26, 0x68, 0x6D, 0x6F, 0xE7, 0xEF, 0xA7, 0xAF, 0xA5
-NTEXT, TEXT = 0x63, 0x23
+INTN, DATETIMN, NVARCHAR, NTEXT = 0x26, 0x6F, 0xE7, 0x63
 COLLATION = bytes([0x09, 0x04, 0xD0, 0x00, 0x34])  # Latin1_General_CI_AS
 TDS74 = 0x74000004
 SP_EXECUTESQL = 10
@@ -78,8 +77,6 @@ def column_type(values):
     kinds = {type(v) for v in values if v is not None}
     if kinds and kinds <= {int}:
         return INTN
-    if kinds and kinds <= {int, float}:
-        return FLTN
     if kinds == {datetime.datetime}:
         return DATETIMN
     return NVARCHAR
@@ -91,8 +88,6 @@ def colmetadata(names, types):
         out += struct.pack("<IH", 0, 0x0001)  # user type, flags: nullable
         if kind == INTN:
             out += bytes([INTN, 8])
-        elif kind == FLTN:
-            out += bytes([FLTN, 8])
         elif kind == DATETIMN:
             out += bytes([DATETIMN, 8])
         else:
@@ -117,8 +112,6 @@ def row(values, types):
             out += b"\x00"
         elif kind == INTN:
             out += b"\x08" + struct.pack("<q", value)
-        elif kind == FLTN:
-            out += b"\x08" + struct.pack("<d", float(value))
         else:  # DATETIMN: days since 1900-01-01 and three-hundredths of a second since midnight
             delta = value - datetime.datetime(1900, 1, 1)
             ticks = round((delta.seconds + delta.microseconds / 1e6) * 300)
@@ -178,42 +171,23 @@ class Reader:
             data += self.take(size)
 
     def value(self):
-        """One RPC parameter: TYPE_INFO, then its value."""
+        """One RPC parameter: TYPE_INFO, then its value. The callers send text only: nvarchar, and
+        ntext for a statement over 4000 characters."""
         kind = self.u8()
-        if kind in (NVARCHAR, NCHAR, BIGVARCHR, BIGCHAR, BIGVARBIN):
+        if kind == NVARCHAR:
             maxlen = self.u16()
-            if kind != BIGVARBIN:
-                self.take(5)  # collation
+            self.take(5)  # collation
             if maxlen == 0xFFFF:
                 raw = self.plp()
             else:
                 size = self.u16()
                 raw = None if size == 0xFFFF else self.take(size)
-            if raw is None or kind == BIGVARBIN:
-                return raw
-            return raw.decode("utf-16-le") if kind in (NVARCHAR, NCHAR) else raw.decode("cp1252")
-        if kind in (NTEXT, TEXT):  # long text, as the client sends a statement over 4000 characters
+            return None if raw is None else raw.decode("utf-16-le")
+        if kind == NTEXT:
             self.u32()  # maximum length
             self.take(5)  # collation
             size = self.u32()
-            if size == 0xFFFFFFFF:
-                return None
-            return self.take(size).decode("utf-16-le" if kind == NTEXT else "cp1252")
-        if kind in (INTN, BITN, FLTN, DATETIMN):
-            self.u8()  # maximum length
-            size = self.u8()
-            raw = self.take(size)
-            if size == 0:
-                return None
-            if kind == INTN:
-                return int.from_bytes(raw, "little", signed=True)
-            if kind == BITN:
-                return raw[0] != 0
-            if kind == FLTN:
-                return struct.unpack("<d" if size == 8 else "<f", raw)[0]
-            days, ticks = struct.unpack("<iI", raw) if size == 8 else struct.unpack("<HH", raw)
-            moment = datetime.datetime(1900, 1, 1) + datetime.timedelta(days=days)
-            return (moment + datetime.timedelta(seconds=ticks / 300 if size == 8 else ticks * 60)).isoformat(" ")
+            return None if size == 0xFFFFFFFF else self.take(size).decode("utf-16-le")
         raise SqlError(8016, f"The stand-in does not take parameters of TDS type 0x{kind:02X}")
 
 

@@ -76,20 +76,6 @@ Public Class MainTests
         MyBase.New("Local")
     End Sub
 
-    ''' <summary>A stored label as SaveVeltanixData leaves it: Version is the revision date.</summary>
-    Private Shared Sub Store(code As String, lang As String, version As String)
-        Using key = Registry.CurrentUser.CreateSubKey(TestEnv.Root & "\Products\" & code & "\" & lang)
-            key.SetValue("ItemName", "stored " & code)
-            key.SetValue("Version", version)
-            key.SetValue("Lang", lang)
-            key.SetValue("timestamp", "2024-12-01 10:00:00")
-        End Using
-    End Sub
-
-    Private Shared Function StoredValue(code As String, lang As String, name As String) As Object
-        Return Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\Products\" & code & "\" & lang)?.GetValue(name)
-    End Function
-
     <Fact>
     Public Sub RefreshListsEveryRemotePairAsNew()
         main.MBTN_UpdateData.PerformClick()
@@ -103,9 +89,9 @@ Public Class MainTests
 
     <Fact>
     Public Sub RefreshColoursEachPairByItsLocalRevision()
-        Store("1001234", "sl", "15.07.2024")   ' same day as the remote revision: up to date
-        Store("1001234", "en", "01.07.2024")   ' older: update
-        Store("33300001", "sl", "01.12.2024")  ' newer than remote: up to date
+        TestEnv.StoreLocal("1001234", "sl", "15.07.2024")   ' same day as the remote revision: up to date
+        TestEnv.StoreLocal("1001234", "en", "01.07.2024")   ' older: update
+        TestEnv.StoreLocal("33300001", "sl", "01.12.2024")  ' newer than remote: up to date
         main.MBTN_UpdateData.PerformClick()
         Assert.Equal(Color.Honeydew, RowOf("1001234", "sl").DefaultCellStyle.BackColor)
         Assert.Equal(Color.MistyRose, RowOf("1001234", "en").DefaultCellStyle.BackColor)
@@ -118,8 +104,8 @@ Public Class MainTests
 
     <Fact>
     Public Sub FilterBoxesRedrawFromTheCachedAnswer()
-        Store("1001234", "sl", "15.07.2024")
-        Store("1001234", "en", "01.07.2024")
+        TestEnv.StoreLocal("1001234", "sl", "15.07.2024")
+        TestEnv.StoreLocal("1001234", "en", "01.07.2024")
         main.MBTN_UpdateData.PerformClick()
         main.RTB_MainLog.Clear()
         main.MCB_Import.Checked = False
@@ -147,15 +133,15 @@ Public Class MainTests
     Public Sub RowImportStoresTheLabelAndReselectsTheRow()
         main.MBTN_UpdateData.PerformClick()
         Choose(RowOf("1001234", "en"), "Import")
-        Assert.Equal("Degreaser Forte", StoredValue("1001234", "en", "ItemName"))
-        Assert.Equal("15.07.2024", StoredValue("1001234", "en", "Version"))
-        Assert.Equal("en", StoredValue("1001234", "en", "Lang"))
-        Assert.Equal("en-GB", StoredValue("1001234", "en", "lang_code"))
-        Assert.Equal("acetone, ethanol", StoredValue("1001234", "en", "Contains.names"))
-        Assert.Equal("Apply to a cloth and wipe.", StoredValue("1001234", "en", "Usage.names"))
-        Assert.Equal("GHS07, GHS02, ", StoredValue("1001234", "en", "Pictograms"))
-        Assert.Equal("Kemika d.o.o.", StoredValue("1001234", "en", "Supplier.name"))
-        Assert.NotNull(StoredValue("1001234", "en", "timestamp"))
+        Assert.Equal("Degreaser Forte", TestEnv.StoredValue("1001234", "en", "ItemName"))
+        Assert.Equal("15.07.2024", TestEnv.StoredValue("1001234", "en", "Version"))
+        Assert.Equal("en", TestEnv.StoredValue("1001234", "en", "Lang"))
+        Assert.Equal("en-GB", TestEnv.StoredValue("1001234", "en", "lang_code"))
+        Assert.Equal("acetone, ethanol", TestEnv.StoredValue("1001234", "en", "Contains.names"))
+        Assert.Equal("Apply to a cloth and wipe.", TestEnv.StoredValue("1001234", "en", "Usage.names"))
+        Assert.Equal("GHS07, GHS02, ", TestEnv.StoredValue("1001234", "en", "Pictograms"))
+        Assert.Equal("Kemika d.o.o.", TestEnv.StoredValue("1001234", "en", "Supplier.name"))
+        Assert.NotNull(TestEnv.StoredValue("1001234", "en", "timestamp"))
         Dim row = RowOf("1001234", "en")
         Assert.Equal(Color.Honeydew, row.DefaultCellStyle.BackColor)
         Assert.True(row.Selected)
@@ -164,11 +150,11 @@ Public Class MainTests
 
     <Fact>
     Public Sub RowUpdateRewritesAnOutdatedLabel()
-        Store("33300001", "sl", "01.07.2024")
+        TestEnv.StoreLocal("33300001", "sl", "01.07.2024")
         main.MBTN_UpdateData.PerformClick()
         Choose(RowOf("33300001", "sl"), "Update")
-        Assert.Equal("20.11.2024", StoredValue("33300001", "sl", "Version"))
-        Assert.Equal("W-REV", StoredValue("33300001", "sl", "warnings.code"))
+        Assert.Equal("20.11.2024", TestEnv.StoredValue("33300001", "sl", "Version"))
+        Assert.Equal("W-REV", TestEnv.StoredValue("33300001", "sl", "warnings.code"))
         Assert.Equal(Color.Honeydew, RowOf("33300001", "sl").DefaultCellStyle.BackColor)
         Assert.Contains("Record id:33300001 updated successfully", main.RTB_MainLog.Text)
     End Sub
@@ -187,7 +173,7 @@ Public Class MainTests
         Assert.Contains("Lang_code: en-GB|2|", shown)
         Assert.Contains("EUH066", shown)
         Assert.Contains("A newer safety data sheet is being prepared.", shown)
-        Assert.Equal("20.11.2024", StoredValue("33300001", "en", "Version"))
+        Assert.Equal("20.11.2024", TestEnv.StoredValue("33300001", "en", "Version"))
         main.MBTN_UpdateData.PerformClick()
         Assert.Equal(Color.Honeydew, RowOf("33300001", "en").DefaultCellStyle.BackColor)
     End Sub
@@ -198,7 +184,7 @@ Public Class MainTests
         Dim progress = ProcessAll(main.MBTN_GetAll)
         Assert.Contains(progress, Function(p) p.EndsWith(" of 5"))
         Assert.All(Rows(), Sub(r) Assert.Equal(Color.Honeydew, r.DefaultCellStyle.BackColor))
-        Assert.Equal("Čistilo za ploščice", StoredValue("204567", "sl", "ItemName"))
+        Assert.Equal("Čistilo za ploščice", TestEnv.StoredValue("204567", "sl", "ItemName"))
         Assert.Contains("All records processed successfully", main.RTB_MainLog.Text)
     End Sub
 
@@ -208,21 +194,21 @@ Public Class MainTests
         ProcessAll(main.MBTN_GetAll, cancelAfter:=1)
         Assert.Contains("Operation cancelled by user.", main.RTB_MainLog.Text)
         Assert.InRange(Rows().Where(Function(r) r.DefaultCellStyle.BackColor = Color.Honeydew).Count(), 1, 4)
-        Assert.Null(StoredValue("33300001", "en", "Version"))
+        Assert.Null(TestEnv.StoredValue("33300001", "en", "Version"))
     End Sub
 
     <Fact>
     Public Sub UpdateAllSavesTheRowsTheFiltersShow()
-        Store("1001234", "en", "01.07.2024")
-        Store("33300001", "sl", "01.07.2024")
+        TestEnv.StoreLocal("1001234", "en", "01.07.2024")
+        TestEnv.StoreLocal("33300001", "sl", "01.07.2024")
         main.MBTN_UpdateData.PerformClick()
         main.MCB_Done.Checked = False
         main.MCB_Import.Checked = False
         Assert.True(main.MBTN_UpdateAll.Enabled)
         ProcessAll(main.MBTN_UpdateAll)
-        Assert.Equal("15.07.2024", StoredValue("1001234", "en", "Version"))
-        Assert.Equal("20.11.2024", StoredValue("33300001", "sl", "Version"))
-        Assert.Null(StoredValue("204567", "sl", "Version"))
+        Assert.Equal("15.07.2024", TestEnv.StoredValue("1001234", "en", "Version"))
+        Assert.Equal("20.11.2024", TestEnv.StoredValue("33300001", "sl", "Version"))
+        Assert.Null(TestEnv.StoredValue("204567", "sl", "Version"))
         Assert.Empty(Rows())
     End Sub
 

@@ -38,17 +38,6 @@ Public Class ServiceTests
         TestEnv.WriteSettings()
     End Sub
 
-    Private Shared Sub StoreLocal(code As String, lang As String, version As String)
-        Dim key = Registry.CurrentUser.CreateSubKey(TestEnv.Root & "\Products\" & code & "\" & lang)
-        key.SetValue("Version", version)
-        key.SetValue("Lang", lang)
-        key.Flush()
-    End Sub
-
-    Private Shared Function LocalVersion(code As String, lang As String) As Object
-        Return Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\Products\" & code & "\" & lang)?.GetValue("Version")
-    End Function
-
     ''' <summary>Runs the update the first tick starts, and returns the event log entries it wrote.</summary>
     Private Function InitialUpdate() As List(Of String)
         Dim before = TestEnv.EventLogMessages().Count
@@ -63,26 +52,26 @@ Public Class ServiceTests
         service.Start()
         Assert.StartsWith("Starting VeltanixDBUService...", TestEnv.EventLogMessages().Last())
         Dim until = Date.Now.AddSeconds(90)
-        While LocalVersion("1001234", "sl") Is Nothing AndAlso Date.Now < until
+        While TestEnv.StoredValue("1001234", "sl", "Version") Is Nothing AndAlso Date.Now < until
             Threading.Thread.Sleep(500)
         End While
         Threading.Thread.Sleep(1000)
         service.Stop()
         Dim written = TestEnv.EventLogMessages().Skip(before).ToList()
         Assert.Contains("Starting initial update procedure.", written)
-        Assert.Equal("15.07.2024", LocalVersion("1001234", "sl"))
+        Assert.Equal("15.07.2024", TestEnv.StoredValue("1001234", "sl", "Version"))
         Assert.Equal("Stopping VeltanixDBUservice ...", written.Last())
     End Sub
 
     <Fact>
     Public Sub UpdateOnLocalStorageSavesNewAndOutdatedLabels()
-        StoreLocal("1001234", "sl", "15.07.2024")
-        StoreLocal("1001234", "en", "01.07.2024")
+        TestEnv.StoreLocal("1001234", "sl", "15.07.2024")
+        TestEnv.StoreLocal("1001234", "en", "01.07.2024")
         Dim written = InitialUpdate()
-        Assert.Equal("15.07.2024", LocalVersion("1001234", "en"))
-        Assert.Equal("20.11.2024", LocalVersion("33300001", "en"))
-        Assert.Equal("02.09.2024", LocalVersion("204567", "sl"))
-        Assert.Equal("Degreaser Forte", Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\Products\1001234\en").GetValue("ItemName"))
+        Assert.Equal("15.07.2024", TestEnv.StoredValue("1001234", "en", "Version"))
+        Assert.Equal("20.11.2024", TestEnv.StoredValue("33300001", "en", "Version"))
+        Assert.Equal("02.09.2024", TestEnv.StoredValue("204567", "sl", "Version"))
+        Assert.Equal("Degreaser Forte", TestEnv.StoredValue("1001234", "en", "ItemName"))
         Assert.Contains("5 records processed successfully", written)
         Dim text = IO.File.ReadAllText(report)
         Assert.Contains("Report start", text)

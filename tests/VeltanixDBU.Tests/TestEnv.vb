@@ -89,6 +89,20 @@ Public Module TestEnv
         Registry.CurrentUser.CreateSubKey(Root & "\Products").Close()
     End Sub
 
+    ''' <summary>A label in the registry's store as SaveVeltanixData leaves it: Version is the revision date.</summary>
+    Public Sub StoreLocal(code As String, lang As String, version As String)
+        Using key = Registry.CurrentUser.CreateSubKey(Root & "\Products\" & code & "\" & lang)
+            key.SetValue("ItemName", "stored " & code)
+            key.SetValue("Version", version)
+            key.SetValue("Lang", lang)
+            key.SetValue("timestamp", "2024-12-01 10:00:00")
+        End Using
+    End Sub
+
+    Public Function StoredValue(code As String, lang As String, name As String) As Object
+        Return Registry.CurrentUser.OpenSubKey(Root & "\Products\" & code & "\" & lang)?.GetValue(name)
+    End Function
+
     Public ReadOnly Property SmtpPort As String
         Get
             Return If(Environment.GetEnvironmentVariable("SMTP_PORT"), "2525")
