@@ -16,11 +16,16 @@ fi
 export LANG=sl_SI.UTF-8
 export MONO_EVENTLOG_TYPE="local:$run/eventlog"
 export MONO_IOMAP=all
-if [ -z "${DISPLAY:-}" ]; then
+# Whether an X server answers on display :$1 (a killed server leaves its socket and lock behind).
+display_up() {
+    python3 -c "import socket; socket.socket(socket.AF_UNIX).connect('/tmp/.X11-unix/X$1')" 2>/dev/null
+}
+if [ -z "${DISPLAY:-}" ] || ! display_up "$(echo "${DISPLAY#*:}" | cut -d. -f1)"; then
     export DISPLAY=:99
-    if ! [ -e /tmp/.X11-unix/X99 ]; then
+    if ! display_up 99; then
+        rm -f /tmp/.X11-unix/X99 /tmp/.X99-lock
         Xvfb :99 -screen 0 1920x1600x24 >"$run/xvfb.log" 2>&1 &
-        sleep 2
+        for _ in $(seq 1 50); do display_up 99 && break; sleep 0.2; done
     fi
 fi
 
