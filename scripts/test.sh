@@ -6,7 +6,7 @@ top="$(cd "$(dirname "$0")/.." && pwd)"
 export TDS_PORT=14330 TDS_DATABASES=VeltanixTest TDS_DIR="$top/run/tds-test"
 export SMTP_PORT=2526 SMTP_LOG="$top/run/smtp-test.log" SERVICES_DIR="$top/run/services-test"
 # Test stand-ins left by an earlier run, of this or another checkout, write elsewhere: they are replaced.
-pkill -f "server.py --port $TDS_PORT" ; pkill -f "DebuggingServer 127.0.0.1:$SMTP_PORT" && sleep 1
+pkill -f "server.py --port $TDS_PORT|DebuggingServer 127.0.0.1:$SMTP_PORT" && sleep 1
 source "$(dirname "$0")/env.sh"
 cd "$here"
 dotnet build VeltanixDBU.slnx -nologo -v q || exit 1
