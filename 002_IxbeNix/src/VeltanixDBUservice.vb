@@ -255,11 +255,11 @@ Public Class VeltanixDBUservice
     End Sub
 
     ''' <summary>
-    ''' Every value read here must exist. GetValue returns Nothing for a missing value and calling
-    ''' ToString on it throws, so reading stops at the first missing value. The fields after it keep
-    ''' what an earlier call stored, or Nothing on the first run. Only the Settings key itself is
-    ''' checked for Nothing; the DBServer, DBUpdater, EmailReport and Logging subkeys are assumed
-    ''' present.
+    ''' The DBServer values, which the wizard writes only for DB storage, are skipped when missing.
+    ''' Every other value read here must exist: GetValue returns Nothing for a missing value and
+    ''' calling ToString on it throws, so reading stops there. The fields after it keep what an
+    ''' earlier call stored, or Nothing on the first run. Only the Settings key itself is checked
+    ''' for Nothing; the DBServer, DBUpdater, EmailReport and Logging subkeys are assumed present.
     ''' </summary>
     Private Function CheckSettingReg() As Boolean
         Try
@@ -274,13 +274,13 @@ Public Class VeltanixDBUservice
                 If LocalRegSettings.GetValue("DataTable").ToString IsNot Nothing Then
                     REGSettingsDataTable = LocalRegSettings.GetValue("DataTable").ToString
                 End If
-                If LocalRegSettingsDBserver.GetValue("DBname").ToString IsNot Nothing Then
+                If LocalRegSettingsDBserver.GetValue("DBname") IsNot Nothing Then
                     REGSettingsDBname = LocalRegSettingsDBserver.GetValue("DBname").ToString
                 End If
-                If LocalRegSettingsDBserver.GetValue("DBserverType").ToString IsNot Nothing Then
+                If LocalRegSettingsDBserver.GetValue("DBserverType") IsNot Nothing Then
                     REGSettingsDBserverType = LocalRegSettingsDBserver.GetValue("DBserverType").ToString
                 End If
-                If LocalRegSettingsDBserver.GetValue("DBserverConnString").ToString IsNot Nothing Then
+                If LocalRegSettingsDBserver.GetValue("DBserverConnString") IsNot Nothing Then
                     REGSettingsDBserverConnString = LocalRegSettingsDBserver.GetValue("DBserverConnString").ToString
                 End If
                 If LocalRegSettings.GetValue("AutoUpdate").ToString IsNot Nothing Then
@@ -818,6 +818,8 @@ Public Class VeltanixDBUservice
                 End If
                 ' Send the email
                 mailClient.Send(reportMessage)
+                ' Lets the report file go for the next update (Mono's MailMessage.Dispose leaves it open).
+                reportMessage.Attachments.Dispose()
 
                 EventLog.WriteEntry("VeltanixDBUService", "Email report sent successfully.", EventLogEntryType.Information)
             Catch ex As Exception

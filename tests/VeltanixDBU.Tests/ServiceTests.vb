@@ -104,11 +104,20 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Public Sub UpdateMailsTheReportWithTheFileAttached()
+    Public Sub UpdateOnLocalStorageMailsTheReportWithTheFileAttached()
         UseEmail()
+        ' On Local storage the wizard writes no DBServer values, and a started service has read no settings yet.
+        For Each name In {"DBname", "DBserverType", "DBserverConnString"}
+            Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\Settings\DBServer\", True).DeleteValue(name)
+        Next
+        VeltanixDBUservice.REGSettingsEmailReporting = Nothing
+        VeltanixDBUservice.REGSettingsLogFilePath = Nothing
+        IO.File.Delete(report)
         Dim mark = TestEnv.MailLog().Length
         Dim written = InitialUpdate()
+        Assert.DoesNotContain(written, Function(m) m.StartsWith("ErrorDF"))
         Assert.Contains("Email report sent successfully.", written)
+        Assert.Contains("Report complete", IO.File.ReadAllText(report))
         TestEnv.Pump(500)
         Dim mail = TestEnv.MailLog().Substring(mark)
         Assert.Contains("Subject: VeltanixDBUservice - Update completed", mail)
@@ -117,6 +126,30 @@ Public Class ServiceTests
         Assert.Contains("Records inserted:</strong> 5", mail)
         Assert.Contains("content-disposition: attachment; filename=VeltanixDBUreport-test.txt", mail)
     End Sub
+
+    <Fact>
+    Public Sub EachUpdateOfOneRunRewritesAndMailsItsOwnReport()
+        UseEmail()
+        service.firstStart = True
+        service.Tick()
+        ' What the next update does first: the mail just sent must have let the report go.
+        IO.File.Open(report, IO.FileMode.Create).Dispose()
+        Dim mark = TestEnv.MailLog().Length
+        Dim written = InitialUpdate()
+        Assert.DoesNotContain(written, Function(m) m.StartsWith("Error"))
+        Dim text = IO.File.ReadAllText(report)
+        Assert.Contains("Record: 204567, language: sl is up to date.", text)
+        Assert.DoesNotContain("Inserting new record", text)
+        TestEnv.Pump(500)
+        Assert.Equal(text, Attachment(TestEnv.MailLog().Substring(mark)))
+    End Sub
+
+    ''' <summary>The text of the file attached to the first mail the SMTP server printed: base64 lines, each as b'...'.</summary>
+    Private Shared Function Attachment(mail As String) As String
+        Dim lines = mail.Split({vbLf}, StringSplitOptions.None).Select(Function(l) l.Trim().TrimStart("b"c).Trim("'"c)).ToList()
+        Dim start = lines.FindIndex(Function(l) l.StartsWith("content-disposition: attachment")) + 2
+        Return Text.Encoding.UTF8.GetString(Convert.FromBase64String(String.Concat(lines.Skip(start).TakeWhile(Function(l) l <> ""))))
+    End Function
 
     <Fact>
     Public Sub AFailedUpdateMailsTheError()
