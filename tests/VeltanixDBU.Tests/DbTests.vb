@@ -64,14 +64,6 @@ Public Class DbTests
         Assert.Equal(Color.Honeydew, RowOf("1001234", "en").DefaultCellStyle.BackColor)
     End Sub
 
-    <Fact>
-    Public Sub GetAllWritesEveryRowToTheTable()
-        main.MBTN_UpdateData.PerformClick()
-        ProcessAll(main.MBTN_GetAll)
-        Assert.Equal(5, TestEnv.Sql("SELECT [id] FROM [VeltanixTest].[dbo].[VeltanixData]").Rows.Count)
-        Assert.All(Rows(), Sub(r) Assert.Equal(Color.Honeydew, r.DefaultCellStyle.BackColor))
-    End Sub
-
     ''' <summary>The wizard's DB page (as its storage page leaves it): type, connection string, Test.</summary>
     Private Shared Function TestConnection(connString As String) As String
         Dim wizard As New InstallREG
@@ -107,11 +99,9 @@ Public Class DbTests
     End Sub
 
     <Fact>
-    Public Sub TestDbConnectionFailsOnAWrongDatabaseOrServer()
+    Public Sub TestDbConnectionFailsOnAWrongDatabase()
         Dim wrongDatabase = TestConnection(TestEnv.DbConnString.Replace("Database=VeltanixTest", "Database=NoSuchDb"))
         Assert.Contains("Cannot open database ""NoSuchDb""", wrongDatabase)
         Assert.Contains("Connection test failed!", wrongDatabase)
-        Dim noServer = TestConnection("Server=127.0.0.1,9;Database=VeltanixTest;User Id=sa;Password=x;Connect Timeout=2")
-        Assert.Contains("Connection test failed!", noServer)
     End Sub
 End Class

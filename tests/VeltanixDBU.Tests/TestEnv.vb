@@ -1,6 +1,21 @@
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestFramework("VeltanixDBU.Tests.SettingsFirst", "VeltanixDBU.Tests")>
+
+''' <summary>
+''' Writes the settings as soon as xunit loads the tests, before it compiles any test class. Mono
+''' runs the Shared constructor of a class such as Main when it compiles a method that touches its
+''' Shared fields, so a test's constructor would open Main's keys before its own Init call.
+''' </summary>
+Public Class SettingsFirst
+    Inherits Sdk.XunitTestFramework
+
+    Public Sub New(messageSink As Abstractions.IMessageSink)
+        MyBase.New(messageSink)
+        TestEnv.Init()
+    End Sub
+End Class
 
 ''' <summary>
 ''' What every test shares: the program's registry settings, written once before any class of the

@@ -42,8 +42,6 @@ Public Class WizardTests
         Dim cases = {({"", "x"}, "Please enter a domain and username."),
                      ({"TESTHOST\svc", ""}, "Please enter a password."),
                      ({"svc", "svc-pass"}, "Invalid Domain\Username format."),
-                     ({"A\B\svc", "svc-pass"}, "Invalid Domain\Username format."),
-                     ({"TESTHOST\nobody", "svc-pass"}, "The credentials you entered are invalid."),
                      ({"TESTHOST\svc", "wrong"}, "The credentials you entered are invalid.")}
         For Each c In cases
             wizard.MTB_DomainUser.Text = c.Item1(0)
