@@ -924,6 +924,12 @@ Public Class Main
     Private Sub MTB_Settings_Click(sender As Object, e As EventArgs) Handles MTB_Settings.Click
         Dim SettingsForm As New InstallREG
         SettingsForm.ShowDialog()
+        ' Mono: the wizard's Application.Exit() closes every form but ends only the wizard's message
+        ' loop, and the quit it posts goes to the closed main form's window: quit the main loop here.
+        If Me.IsDisposed Then
+            My.Application.ApplicationContext.MainForm = Nothing
+            Application.Exit()
+        End If
     End Sub
 
     Private Sub MetroButton1_Click(sender As Object, e As EventArgs)
