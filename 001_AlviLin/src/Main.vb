@@ -128,6 +128,8 @@ Public Class Main
 
                 contextMenu.Items.Add(recordMenuItem)
                 contextMenu.Items.Add(viewMenuItem)
+                ' Mono leaves a menu open when another one is shown, as this handler does twice a click.
+                DGV_MainTBL.ContextMenuStrip?.Close()
                 DGV_MainTBL.ContextMenuStrip = contextMenu
 
                 ' Both actions read SelectedRows(0), not e.RowIndex, so they act on the selected

@@ -40,14 +40,17 @@ Public MustInherit Class MainFormTest
         GetType(DataGridView).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.DGV_MainTBL, {args})
     End Sub
 
-    ''' <summary>Selects the row, right-clicks it and clicks the menu item with that text.</summary>
-    Protected Sub Choose(row As DataGridViewRow, item As String)
+    ''' <summary>Selects the row, right-clicks it and clicks the menu item with that text; returns the menus the right-click opened.</summary>
+    Protected Function Choose(row As DataGridViewRow, item As String) As List(Of ContextMenuStrip)
+        Dim menus As New List(Of ContextMenuStrip)
+        Dim opened As EventHandler = Sub() menus.Add(main.DGV_MainTBL.ContextMenuStrip)
+        AddHandler main.DGV_MainTBL.ContextMenuStripChanged, opened
         row.Selected = True
         GridMouse("OnCellMouseClick", 0, row.Index, MouseButtons.Right)
-        Dim menuItem = main.DGV_MainTBL.ContextMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = item)
-        main.DGV_MainTBL.ContextMenuStrip.Close()
-        menuItem.PerformClick()
-    End Sub
+        RemoveHandler main.DGV_MainTBL.ContextMenuStripChanged, opened
+        main.DGV_MainTBL.ContextMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = item).PerformClick()
+        Return menus
+    End Function
 
     ''' <summary>Clicks the progress dialog's Cancel once it has counted the given number of rows.</summary>
     Protected Function ProcessAll(button As Button, Optional cancelAfter As Integer = -1) As List(Of String)
@@ -132,7 +135,8 @@ Public Class MainTests
     <Fact>
     Public Sub RowImportStoresTheLabelAndReselectsTheRow()
         main.MBTN_UpdateData.PerformClick()
-        Choose(RowOf("1001234", "en"), "Import")
+        Dim menus = Choose(RowOf("1001234", "en"), "Import")
+        Assert.All(menus, Sub(m) Assert.False(m.Visible))
         Assert.Equal("Degreaser Forte", TestEnv.StoredValue("1001234", "en", "ItemName"))
         Assert.Equal("15.07.2024", TestEnv.StoredValue("1001234", "en", "Version"))
         Assert.Equal("en", TestEnv.StoredValue("1001234", "en", "Lang"))
