@@ -30,10 +30,10 @@ Public Class RecInfo
     'Misc
     Dim apiUrl As String = "https://my.veltanix.net/api/v1/reports/product/label"
     ''' <summary>
-    ''' Read once per form instance. A missing APIKey value is replaced by the literal
-    ''' "DefaultAPIKey", so the request still goes out with that token.
+    ''' Read once per form instance. A missing APIKey value, or Settings key, is replaced by the
+    ''' literal "DefaultAPIKey", so the request still goes out with that token.
     ''' </summary>
-    Dim accessToken As String = If(Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Settings").GetValue("APIKey"), "DefaultAPIKey").ToString()
+    Dim accessToken As String = If(Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Settings")?.GetValue("APIKey"), "DefaultAPIKey").ToString()
     'Query variables
     Dim QueryCode As Integer
     Dim QueryLang As String
@@ -83,11 +83,12 @@ Public Class RecInfo
     End Sub
 
     ''' <summary>
-    ''' Looks up a registry value named after the code passed in.
+    ''' Looks up a registry value named after the code passed in; a code without one is returned as
+    ''' it is, as SaveVeltanixData stores it.
     ''' </summary>
     Private Function GetLangCode(inp As String) As String
         If REG_Lang_codes IsNot Nothing Then
-            GetLangCode = REG_Lang_codes.GetValue(inp).ToString()
+            GetLangCode = If(REG_Lang_codes.GetValue(inp), inp).ToString()
         Else
             Return "sl"
         End If
@@ -190,15 +191,15 @@ Public Class RecInfo
                                 Name = productObject("ItemName").ToString()
 
                                 If productObject("Contains") IsNot Nothing Then
-                                    ' Each pass replaces the cell, so only the last entry's text
-                                    ' is kept. The same applies to every loop below that writes
-                                    ' one column. Here names are joined with ", ".
+                                    ' Each entry adds a line of its own to the cell. The same
+                                    ' applies to every loop below that writes one column. Here
+                                    ' names are joined with ", ".
                                     For Each itemContains In productObject("Contains")
 
                                         Dim titleC As String = itemContains("title").ToString()
                                         Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
 
-                                        row("Contains") = titleC.ToString() & " " & namesC.ToString()
+                                        row("Contains") = If(row.IsNull("Contains"), "", row("Contains") & vbNewLine) & titleC.ToString() & " " & namesC.ToString()
                                     Next
                                 End If
 
@@ -207,85 +208,85 @@ Public Class RecInfo
                                 ' space, e.g. ["X1","X2"] gives "X1 X2".
                                 For Each itemContains In productObject("H_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("H_Phrases") = namesC.ToString()
+                                    row("H_Phrases") = If(row.IsNull("H_Phrases"), "", row("H_Phrases") & vbNewLine) & namesC.ToString()
                                 Next
 
                                 For Each itemContains In productObject("EUH_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("EUH_Phrases") = namesC.ToString()
+                                    row("EUH_Phrases") = If(row.IsNull("EUH_Phrases"), "", row("EUH_Phrases") & vbNewLine) & namesC.ToString()
                                 Next
 
                                 For Each itemContains In productObject("P_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("P_Phrases") = namesC.ToString()
+                                    row("P_Phrases") = If(row.IsNull("P_Phrases"), "", row("P_Phrases") & vbNewLine) & namesC.ToString()
                                 Next
 
                                 For Each itemContains In productObject("O_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("O_Phrases") = namesC.ToString()
+                                    row("O_Phrases") = If(row.IsNull("O_Phrases"), "", row("O_Phrases") & vbNewLine) & namesC.ToString()
                                 Next
 
                                 For Each itemContains In productObject("PPP_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("PPP_Phrases") = namesC.ToString()
+                                    row("PPP_Phrases") = If(row.IsNull("PPP_Phrases"), "", row("PPP_Phrases") & vbNewLine) & namesC.ToString()
                                 Next
 
-                                ' Only the last link's url is kept.
+                                ' Each link's url on a line of its own.
                                 For Each itemLink In productObject("Links")
-                                    row("Links") = itemLink("url").ToString()
+                                    row("Links") = If(row.IsNull("Links"), "", row("Links") & vbNewLine) & itemLink("url").ToString()
                                 Next
 
                                 For Each itemContains In productObject("Storage")
                                     Dim titleC As String = itemContains("title").ToString()
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("Storage") = titleC.ToString() & " " & namesC.ToString()
+                                    row("Storage") = If(row.IsNull("Storage"), "", row("Storage") & vbNewLine) & titleC.ToString() & " " & namesC.ToString()
                                 Next
 
                                 For Each itemContains In productObject("Usage")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("Usage") = namesC.ToString()
+                                    row("Usage") = If(row.IsNull("Usage"), "", row("Usage") & vbNewLine) & namesC.ToString()
                                 Next
 
                                 For Each itemContains In productObject("UsageAgainst")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("UsageAgainst") = namesC
+                                    row("UsageAgainst") = If(row.IsNull("UsageAgainst"), "", row("UsageAgainst") & vbNewLine) & namesC
                                 Next
 
                                 For Each itemContains In productObject("voc")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("voc") = namesC
+                                    row("voc") = If(row.IsNull("voc"), "", row("voc") & vbNewLine) & namesC
                                 Next
 
                                 For Each itemContains In productObject("MandatoryText")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("MandatoryText") = namesC
+                                    row("MandatoryText") = If(row.IsNull("MandatoryText"), "", row("MandatoryText") & vbNewLine) & namesC
                                 Next
 
                                 ' The Label* and DetergentsRegulation fields join names with ", ",
                                 ' not a space.
                                 For Each itemContains In productObject("LabelDescription")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelDescription") = namesC
+                                    row("LabelDescription") = If(row.IsNull("LabelDescription"), "", row("LabelDescription") & vbNewLine) & namesC
                                 Next
 
                                 For Each itemContains In productObject("LabelInstruction")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelInstruction") = namesC
+                                    row("LabelInstruction") = If(row.IsNull("LabelInstruction"), "", row("LabelInstruction") & vbNewLine) & namesC
                                 Next
 
                                 For Each itemContains In productObject("LabelAdditionalInformation")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelAdditionalInformation") = namesC
+                                    row("LabelAdditionalInformation") = If(row.IsNull("LabelAdditionalInformation"), "", row("LabelAdditionalInformation") & vbNewLine) & namesC
                                 Next
 
                                 For Each itemContains In productObject("LabelExpirationDate")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelExpirationDate") = namesC
+                                    row("LabelExpirationDate") = If(row.IsNull("LabelExpirationDate"), "", row("LabelExpirationDate") & vbNewLine) & namesC
                                 Next
 
                                 For Each itemContains In productObject("DetergentsRegulation")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("DetergentsRegulation") = namesC
+                                    row("DetergentsRegulation") = If(row.IsNull("DetergentsRegulation"), "", row("DetergentsRegulation") & vbNewLine) & namesC
                                 Next
 
                                 ' The JObject indexer is case-sensitive, so "UN_NUmber" must match
@@ -308,10 +309,10 @@ Public Class RecInfo
                                     row("Pictograms") = pic.ToString() & ", " & row("Pictograms")
                                 Next
 
-                                ' Optional key. Only the last signal word's name is kept.
+                                ' Optional key. Each signal word's name on a line of its own.
                                 If productObject("SignalWords") IsNot Nothing Then
                                     For Each pic In productObject("SignalWords")
-                                        row("SignalWords") = pic("name").ToString()
+                                        row("SignalWords") = If(row.IsNull("SignalWords"), "", row("SignalWords") & vbNewLine) & pic("name").ToString()
                                     Next
                                 End If
 

@@ -38,7 +38,7 @@ Public Class SaveVeltanixData
 
         'varijables for the query
         Dim REG_ApiKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Settings")
-        Dim APIKey As String = If(REG_ApiKey.GetValue("APIKey"), "DefaultAPIKey").ToString()
+        Dim APIKey As String = If(REG_ApiKey?.GetValue("APIKey"), "DefaultAPIKey").ToString()
 
         ' Columns added without a type default to String, so every field is kept as text, or as
         ' DBNull until it is set.
@@ -269,10 +269,9 @@ Public Class SaveVeltanixData
                             productRow("DetergentsRegulation.names") = detergentsRegulationNames.ToString
                         Next
 
-                        If productDetail("Supplier") IsNot Nothing Then
-                            ' The IsNot Nothing check only excludes a missing key. A Supplier that
-                            ' is JSON null or not an object makes this TryCast yield Nothing, the
-                            ' next line throws, and the whole call ends in the outer handler.
+                        If TypeOf productDetail("Supplier") Is JObject Then
+                            ' A Supplier that is missing, JSON null or not an object leaves the
+                            ' supplier columns DBNull.
                             Dim supplierDetail As JObject = TryCast(productDetail("Supplier"), JObject)
                             productRow("Supplier.name") = supplierDetail("name").ToString
                             productRow("Supplier.address") = supplierDetail("address").ToString
@@ -424,8 +423,8 @@ Public Class SaveVeltanixData
                         If ProductCode <> "" And Lang <> "" Then
                             'check if record exists && if not then insert
                             Dim REGSettingsDBserverConnString As String = Main.REGSettingsDBserverConnString
-                            ' This stays False when the existence check throws. A failed lookup
-                            ' therefore sends the row down the INSERT branch.
+                            ' A failed existence check skips the row, as whether it exists is
+                            ' unknown.
                             Dim recordExists As Boolean
                             ' This is left Nothing if the constructor throws, which is why the
                             ' Finally checks for Nothing before closing.
@@ -459,8 +458,10 @@ Public Class SaveVeltanixData
                                 checkConnection.Close()
                             Catch ex As SqlException
                                 System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "SQL Error @ line " & GetLineNumber() & " while retriving data from SQLDB with message: " & ex.Message, EventLogEntryType.Error)
+                                Continue For
                             Catch ex As Exception
                                 System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while retriving data from SQLDB with message: " & ex.Message, EventLogEntryType.Error)
+                                Continue For
                             Finally
                                 If checkConnection IsNot Nothing AndAlso checkConnection.State = ConnectionState.Open Then
                                     checkConnection.Close()
@@ -610,17 +611,16 @@ Public Class SaveVeltanixData
                                     MSSQLcommand.Parameters.AddWithValue("@lang_code", lang_code)
                                     MSSQLcommand.ExecuteNonQuery()
                                     SQLConnection2.Close()
+                                    System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Record updated successfully", EventLogEntryType.Information)
                                     Exit Try
                                 Catch ex As SqlException
                                     System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "SQL Error @ line " & GetLineNumber() & " while updating records with message: " & ex.Message, EventLogEntryType.Error)
                                 Catch ex As Exception
                                     System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while updating records with message: " & ex.Message, EventLogEntryType.Error)
                                 Finally
-                                    ' A Finally block runs after success and after either Catch,
-                                    ' and Exit Try still passes through it. This information entry
-                                    ' is therefore written even when the update failed, so read it
-                                    ' together with any error entry just before it.
-                                    System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Record updated successfully", EventLogEntryType.Information)
+                                    ' Runs after success and after either Catch, and Exit Try still
+                                    ' passes through it, so the connection is closed either way.
+                                    SQLConnection2.Close()
                                 End Try
 
                             Else
@@ -768,7 +768,7 @@ Public Class SaveVeltanixData
                                     MSSQLcommand.Parameters.AddWithValue("@ProductCode", rowValues("ProductCode"))
                                     MSSQLcommand.Parameters.AddWithValue("@ProductCodeDetail", rowValues("ProductCodeDetail"))
                                     MSSQLcommand.Parameters.AddWithValue("@ItemName", rowValues("ItemName"))
-                                    MSSQLcommand.Parameters.AddWithValue("@ContainsTitle", ContainsTitle)
+                                    MSSQLcommand.Parameters.AddWithValue("@ContainsTitle", rowValues("Contains.title"))
                                     MSSQLcommand.Parameters.AddWithValue("@ContainsNames", rowValues("Contains.names"))
                                     MSSQLcommand.Parameters.AddWithValue("@H_PhrasesTitle", rowValues("H_Phrases.title"))
                                     MSSQLcommand.Parameters.AddWithValue("@H_PhrasesNames", rowValues("H_Phrases.names"))
@@ -831,16 +831,15 @@ Public Class SaveVeltanixData
                                     MSSQLcommand.Parameters.AddWithValue("@lang_code", rowValues("lang_code"))
                                     MSSQLcommand.ExecuteNonQuery()
                                     SQLConnection2.Close()
+                                    System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Record inserted successfully", EventLogEntryType.Information)
                                     Exit Try
                                 Catch ex As SqlException
                                     System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "SQL Error @ line " & GetLineNumber() & " while inserting records with message: " & ex.Message, EventLogEntryType.Error)
                                 Catch ex As Exception
                                     System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while inserting records with message: " & ex.Message, EventLogEntryType.Error)
                                 Finally
-                                    ' As with the update, this Finally writes the success entry
-                                    ' after the Catch blocks as well, so it does not prove the
-                                    ' insert succeeded.
-                                    System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Record inserted successfully", EventLogEntryType.Information)
+                                    ' As with the update, the connection is closed either way.
+                                    SQLConnection2.Close()
                                 End Try
                             End If
 
@@ -864,10 +863,10 @@ Public Class SaveVeltanixData
 
                         ' This opens the Products key for writing and returns Nothing if it does
                         ' not exist. CreateSubKey on Nothing then throws and is logged below.
-                        Dim REG_Products = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Products", True)
+                        Using REG_Products = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Products", True)
                         ' This creates or opens a nested key for product and language, so saving
                         ' the same pair again overwrites the values in place.
-                        Dim REG_Product = REG_Products.CreateSubKey(ProductCode & "\" & Lang)
+                        Using REG_Product = REG_Products.CreateSubKey(ProductCode & "\" & Lang)
 
                         REG_Product.SetValue("UFI_Number", UFI_Number)
                         REG_Product.SetValue("ProductCode", ProductCode)
@@ -934,6 +933,8 @@ Public Class SaveVeltanixData
                         ' The local path stores the client's local time as text. The DB path uses
                         ' the server's CURRENT_TIMESTAMP instead.
                         REG_Product.SetValue("timestamp", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
+                        End Using
+                        End Using
 
                     Catch ex As Exception
                         System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while saving records to the registry with message: " & ex.Message, EventLogEntryType.Error)
@@ -945,10 +946,11 @@ Public Class SaveVeltanixData
         Catch ex As Exception
             System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while saving records with ex message: " & ex.Message, EventLogEntryType.Error)
             System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while saving records with ex Stacktrace: " & ex.StackTrace, EventLogEntryType.Error)
+            Return False
         End Try
 
-        ' Every path reaches this line, so True only means the call finished. Failures are
-        ' recorded only in the event log.
+        ' A request or response that fails ends in the handler above with False. A row whose save
+        ' fails is recorded only in the event log.
         Return True
     End Function
 
@@ -964,11 +966,11 @@ Public Class SaveVeltanixData
         If REG_Lang_codes IsNot Nothing Then
             Try
                 ' GetValue returns Nothing for a name that is not present. ToString then throws,
-                ' the error is logged, and langCode stays Nothing, which is what this function
-                ' returns.
+                ' the error is logged, and the language itself is returned, as the service does.
                 langCode = REG_Lang_codes.GetValue(inp).ToString
             Catch ex As Exception
                 System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while getting lang code with message: " & ex.Message, EventLogEntryType.Error)
+                langCode = inp
             End Try
         Else
             langCode = "sl"

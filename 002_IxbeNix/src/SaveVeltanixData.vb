@@ -49,6 +49,8 @@ Public Class SaveVeltanixData
                 ' TryCast yields Nothing if the parsed value is not an array.
                 VeltanixPruducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(correctedJSON.ToString), JArray)
             Catch ex As Exception
+                ' The previous call's products must not be stored again under this call's codes.
+                VeltanixPruducts = Nothing
                 EventLog.WriteEntry("VeltanixDBUService", "Error while deserializing JSON response." & vbNewLine & "Error message: " & ex.Message & vbNewLine &
                                                           "Query string: " & queryString, EventLogEntryType.Warning)
             End Try
@@ -276,9 +278,9 @@ Public Class SaveVeltanixData
                             veltanixProductRow("DetergentsRegulation.names") = names.ToString()
                         Next
 
-                        ' Supplier may be absent. Its nine columns then stay DBNull. If it is
-                        ' present, all six scalar keys and "titles" must exist.
-                        If ProductDetails("Supplier") IsNot Nothing Then
+                        ' Supplier may be absent or JSON null. Its nine columns then stay DBNull. If
+                        ' it is an object, all six scalar keys and "titles" must exist.
+                        If TypeOf ProductDetails("Supplier") Is JObject Then
                             Dim Supplier As JObject = TryCast(ProductDetails("Supplier"), JObject)
 
                             veltanixProductRow("Supplier.name") = Supplier("name").ToString()
@@ -464,12 +466,14 @@ Public Class SaveVeltanixData
 
                             REM On error SQL
                             Catch sql_Esx As SqlClient.SqlException
-                                ' When the lookup fails, Exists keeps its initial False, and the
-                                ' code continues to the INSERT branch below.
+                                ' When the lookup fails, whether the row exists is unknown, so the
+                                ' row is skipped rather than inserted a second time.
                                 EventLog.WriteEntry("VeltanixDBUService", "SQL Error @ line " & GetLineNumber() & " while retrieving data from SQLDB with message: " & sql_Esx.Message, EventLogEntryType.Error)
+                                Continue For
                             REM On error general
                             Catch ex As Exception
                                 EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while retrieving data from SQLDB with message: " & ex.Message, EventLogEntryType.Error)
+                                Continue For
                             Finally
                                 ' Runs after both the normal path and the error path, so the
                                 ' lookup connection is never left open here.
@@ -619,8 +623,6 @@ Public Class SaveVeltanixData
                                     ' Only one row is affected, since the count above found
                                     ' exactly one.
                                     Command.ExecuteNonQuery()
-                                    ' On an error this close is skipped and dbConnection stays
-                                    ' open. The next row opens its own connections.
                                     dbConnection.Close()
 
                                 REM On error SQL
@@ -629,6 +631,8 @@ Public Class SaveVeltanixData
                                 REM On error general
                                 Catch ex As Exception
                                     EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while updating records with message: " & ex.Message, EventLogEntryType.Error)
+                                Finally
+                                    dbConnection.Close()
                                 End Try
                             Else
                                 Try
@@ -770,7 +774,7 @@ Public Class SaveVeltanixData
                                     Command.Parameters.AddWithValue("@ProductCode", row("ProductCode"))
                                     Command.Parameters.AddWithValue("@ProductCodeDetail", row("ProductCodeDetail"))
                                     Command.Parameters.AddWithValue("@ItemName", row("ItemName"))
-                                    Command.Parameters.AddWithValue("@ContainsTitle", Contains_title)
+                                    Command.Parameters.AddWithValue("@ContainsTitle", row("Contains.title"))
                                     Command.Parameters.AddWithValue("@ContainsNames", row("Contains.names"))
                                     Command.Parameters.AddWithValue("@H_PhrasesTitle", row("H_Phrases.title"))
                                     Command.Parameters.AddWithValue("@H_PhrasesNames", row("H_Phrases.names"))
@@ -838,6 +842,8 @@ Public Class SaveVeltanixData
                                     EventLog.WriteEntry("VeltanixDBUService", "SQL Error @ line " & GetLineNumber() & " while inserting records with message: " & sql_esX.Message, EventLogEntryType.Error)
                                 Catch ex As Exception
                                     EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while inserting records with message: " & ex.Message, EventLogEntryType.Error)
+                                Finally
+                                    dbConnection.Close()
                                 End Try
                             End If
                         End If
@@ -855,7 +861,7 @@ Public Class SaveVeltanixData
                         ' The Products key must already exist under HKCU. OpenSubKey returns
                         ' Nothing otherwise, the call throws, and the Catch below logs it.
                         ' CreateSubKey opens or creates the nested ProductCode\Lang key.
-                        Dim regLocalProductsKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Products", True).CreateSubKey(ProductCode & "\" & Lang)
+                        Using regProductsKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Products", True), regLocalProductsKey As RegistryKey = regProductsKey.CreateSubKey(ProductCode & "\" & Lang)
                         ' Every value is written as a string. Absent fields become "", and values
                         ' from a previous save are replaced.
                         regLocalProductsKey.SetValue("UFI_Number", UFI_Number)
@@ -923,6 +929,7 @@ Public Class SaveVeltanixData
                         ' Written in local time as "yyyy-MM-dd HH:mm:ss" with a 24-hour clock. The
                         ' database branch uses the server's CURRENT_TIMESTAMP instead.
                         regLocalProductsKey.SetValue("timestamp", System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
+                        End Using
 
                     Catch ex As Exception
                         EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while saving records to the registry with message: " & ex.Message, EventLogEntryType.Error)

@@ -505,8 +505,11 @@ Public Class VeltanixDBUservice
 
                         ' Add the row to DBdata
                         DBdata.Rows.Add(newRow)
+                        languageKey.Close()
                     Next
+                    productCodeKey.Close()
                 Next
+                productsKey.Close()
             End If
         Catch ex As Exception
             EventLog.WriteEntry("VeltanixDBUService", "Error @ line " & GetLineNumber() & " while reading registry: " & ex.Message, EventLogEntryType.Error)
@@ -817,9 +820,15 @@ Public Class VeltanixDBUservice
                     reportMessage.Attachments.Add(reportAttachment)
                 End If
                 ' Send the email
-                mailClient.Send(reportMessage)
-                ' Lets the report file go for the next update (Mono's MailMessage.Dispose leaves it open).
-                reportMessage.Attachments.Dispose()
+                Try
+                    mailClient.Send(reportMessage)
+                Finally
+                    ' Lets the report file go for the next update, sent or not (Mono's
+                    ' MailMessage.Dispose leaves the attachments open).
+                    reportMessage.Attachments.Dispose()
+                    reportMessage.Dispose()
+                    mailClient.Dispose()
+                End Try
 
                 EventLog.WriteEntry("VeltanixDBUService", "Email report sent successfully.", EventLogEntryType.Information)
             Catch ex As Exception

@@ -60,7 +60,7 @@ def label(data, query):
         body.setdefault(field, [])
     for field in TEXT_FIELDS:
         body.setdefault(field, "")
-    supplier = body.setdefault("Supplier", {})
+    supplier = body.setdefault("Supplier", {}) or {}  # a Supplier that the data file sets to null stays null
     for field in SUPPLIER_FIELDS:
         supplier.setdefault(field, "")
     supplier.setdefault("titles", [])

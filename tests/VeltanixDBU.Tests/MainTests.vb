@@ -176,10 +176,31 @@ Public Class MainTests
         Assert.StartsWith("Spray lacquer|Version: 2 / Revision: ", shown)
         Assert.Contains("Lang_code: en-GB|2|", shown)
         Assert.Contains("EUH066", shown)
+        Assert.Contains("Contains: xylene", shown)
+        Assert.Contains("Contains less than 1 %: butanone", shown)
         Assert.Contains("A newer safety data sheet is being prepared.", shown)
         Assert.Equal("20.11.2024", TestEnv.StoredValue("33300001", "en", "Version"))
         main.MBTN_UpdateData.PerformClick()
         Assert.Equal(Color.Honeydew, RowOf("33300001", "en").DefaultCellStyle.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub ALanguageTheCodeMapLacksIsShownAndStoredAsItsOwnCode()
+        Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\lang_codes", True).DeleteValue("en")
+        Try
+            main.MBTN_UpdateData.PerformClick()
+            Dim shown As String = Nothing
+            TestEnv.WithDialogs(Sub() Choose(RowOf("33300001", "en"), "View"),
+                                Sub(f)
+                                    Dim info = DirectCast(f, RecInfo)
+                                    shown = info.MLBL_SubTitle.Text
+                                    info.MBTN_UpdateAll.PerformClick()
+                                End Sub)
+            Assert.EndsWith("Lang_code: en", shown)
+            Assert.Equal("en", TestEnv.StoredValue("33300001", "en", "lang_code"))
+        Finally
+            TestEnv.Write("\lang_codes", "en", "en-GB")
+        End Try
     End Sub
 
     <Fact>

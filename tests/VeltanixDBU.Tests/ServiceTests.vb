@@ -152,6 +152,16 @@ Public Class ServiceTests
     End Function
 
     <Fact>
+    Public Sub ALabelThatFailsStoresNoEarlierOne()
+        VeltanixDBUservice.REGSettingsStorType = "Local"
+        VeltanixDBUservice.REGSettingsAPIKey = "test-api-key"
+        IxbeNix.SaveVeltanixData.LabelModel("1001234", "en", "15.07.2024")
+        IxbeNix.SaveVeltanixData.LabelModel("9999999", "sl", "01.01.2024")
+        Assert.Equal("15.07.2024", TestEnv.StoredValue("1001234", "en", "Version"))
+        Assert.Null(TestEnv.StoredValue("1001234", "sl", "Version"))
+    End Sub
+
+    <Fact>
     Public Sub AFailedUpdateMailsTheError()
         UseEmail()
         TestEnv.Write("\Settings", "StorType", "DB")
