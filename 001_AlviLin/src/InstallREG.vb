@@ -109,9 +109,9 @@ Public Class InstallREG
 
         Try
             ' Validate credentials
-            Using context As New PrincipalContext(ContextType.Machine, Environment.MachineName)
-                ' Validation checks local machine accounts only and uses just the user name. The
-                ' domain part split off above is stored but never checked.
+            Using context As New PrincipalContext(If(String.Equals(domain, Environment.MachineName, StringComparison.OrdinalIgnoreCase), ContextType.Machine, ContextType.Domain), domain)
+                ' A domain part that names this machine checks a local account; any other names
+                ' the domain whose account is checked.
                 If Not context.ValidateCredentials(username, enteredPass) Then
                     MessageBox.Show("The credentials you entered are invalid. Please double-check your username and password and try again.", "Invalid Credentials", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return

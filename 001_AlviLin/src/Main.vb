@@ -132,8 +132,9 @@ Public Class Main
                 DGV_MainTBL.ContextMenuStrip?.Close()
                 DGV_MainTBL.ContextMenuStrip = contextMenu
 
-                ' Both actions read SelectedRows(0), not e.RowIndex, so they act on the selected
-                ' row.
+                ' Both actions read SelectedRows(0), not e.RowIndex, so the clicked row is selected
+                ' for them to act on.
+                DGV_MainTBL.Rows(e.RowIndex).Selected = True
                 AddHandler recordMenuItem.Click, Sub()
                                                      SaveData()
                                                  End Sub
@@ -194,11 +195,10 @@ Public Class Main
                 REGSettingsDBUpdaterIMP = If(LocalRegSettingsDBUpdater.GetValue("ImportRecords"), "DefaultImportRecords").ToString()
                 REGSettingsDBUpdaterUPD = If(LocalRegSettingsDBUpdater.GetValue("UpdateRecords"), "DefaultUpdateRecords").ToString()
                 REGSettingsDBUpdaterDAY = If(LocalRegSettingsDBUpdater.GetValue("DayOfWeek"), "DefaultDayOfWeek").ToString()
-                ' EmailReporting and Logging must hold Boolean text. The placeholder string makes
-                ' CBool throw, which stops loading of the fields below.
-                REGSettingsEmailReporting = CBool(If(LocalRegSettings.GetValue("EmailReporting"), "DefaultEmailReporting").ToString())
+                ' EmailReporting and Logging must hold Boolean text; a missing one reads as False.
+                REGSettingsEmailReporting = CBool(If(LocalRegSettings.GetValue("EmailReporting"), "False").ToString())
                 REGSettingsEmailAddress = If(LocalRegSettingsEmailReporting.GetValue("EmailAddress"), "DefaultEmailAddress").ToString()
-                REGSettingsLogging = CBool(If(LocalRegSettings.GetValue("Logging"), "DefaultLogging").ToString())
+                REGSettingsLogging = CBool(If(LocalRegSettings.GetValue("Logging"), "False").ToString())
                 REGSettingsLogFilePath = If(LocalRegSettingsLogging.GetValue("LogReportFile"), "DefaultLogReportFile").ToString()
                 REGSettingsVeltanixSearchArgs = If(LocalRegSettings.GetValue("VeltanixSearchArgs"), "DefaultVeltanixSearchArgs").ToString()
 
@@ -306,7 +306,7 @@ Public Class Main
 
             Dim _connectionToChemiuData As String
             _connectionToChemiuData = REGSettingsDBserverConnString
-            Dim conToChemiuData As New SqlConnection(_connectionToChemiuData)
+            Using conToChemiuData As New SqlConnection(_connectionToChemiuData)
             conToChemiuData.Open()
             ' The database name is bracket-quoted with any "]" doubled, so a name a]b becomes
             ' [a]]b]. The schema dbo and the table VeltanixData are fixed.
@@ -316,6 +316,7 @@ Public Class Main
             selectAdapter.Fill(DBdata)
             Me.Inform(Color.Black, "Processing results ...")
             conToChemiuData.Close()
+            End Using
 
         Catch ex As SqlException
             Me.Inform(Color.OrangeRed, "NCE021sql" + ex.Message)
@@ -484,8 +485,11 @@ Public Class Main
 
                         ' Add the row to the DataTable
                         DBdata.Rows.Add(row)
+                        langKey.Close()
                     Next
+                    productKey.Close()
                 Next
+                baseKey.Close()
             End If
         Catch ex As Exception
             Me.Inform(Color.Red, "ERROR 1188: " & ex.Message)
@@ -847,13 +851,14 @@ Public Class Main
         Try
             Dim _connectionToChemiuData As String
             _connectionToChemiuData = REGSettingsDBserverConnString
-            Dim conToChemiuData As New SqlConnection(_connectionToChemiuData)
+            Using conToChemiuData As New SqlConnection(_connectionToChemiuData)
             conToChemiuData.Open()
             Dim selectCommand = New SqlCommand("SELECT * FROM [" + Replace(REGSettingsDBname, "]", "]]") + "].[dbo].[VeltanixData]", conToChemiuData)
             Dim selectAdapter As New SqlDataAdapter(selectCommand)
 
             selectAdapter.Fill(DBdata)
             conToChemiuData.Close()
+            End Using
 
             DGV_MainTBL.Rows.Clear()
             DGV_MainTBL.Columns.Clear()

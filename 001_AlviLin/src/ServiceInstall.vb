@@ -62,8 +62,9 @@ Public Class ServiceInstall
                 EventLog.WriteEntry("VeltanixDBUServiceInstaller", "ERR99: Service already exists.", EventLogEntryType.Warning)
             End If
         Catch ex As Exception
-            ' Every failure ends here and is not rethrown; callers cannot see it.
+            ' Every failure is logged here and passed on to the caller.
             EventLog.WriteEntry("VeltanixDBUServiceInstaller", "Service Installer Exception 02: " & ex.Message & vbNewLine & " Stack: " & ex.StackTrace & vbNewLine, EventLogEntryType.Error)
+            Throw
         End Try
     End Sub
 

@@ -23,12 +23,13 @@ Public Class ServiceSetupDialog
 
         If ServiceExists(MTB_ServiceName.Text) Then
             flagSrv = True
-            Dim serviceController As New ServiceController(MTB_ServiceName.Text)
+            Using serviceController As New ServiceController(MTB_ServiceName.Text)
             If serviceController.Status = ServiceControllerStatus.Running Then
                 flagRun = True
             Else
                 flagRun = False
             End If
+            End Using
         Else
             flagSrv = False
         End If
@@ -83,10 +84,13 @@ Public Class ServiceSetupDialog
             Using p As Process = Process.Start(psi)
                 p.WaitForExit()
                 Dim output As String = p.StandardOutput.ReadToEnd()
+                If p.ExitCode <> 0 Then Throw New Exception(output)
             End Using
         Catch ex As Exception
             Inform(Color.Red, "Error deleting service: " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace)
         Finally
+            ' The labels follow what the service manager says, not the attempt.
+            If Not ServiceExists(serviceName) Then
             MBTN_InstallService.Text = "INSTALL SERVICE"
             MBTN_InstallService.Enabled = True
             MBTN_RunService.Text = "START SERVICE"
@@ -97,6 +101,7 @@ Public Class ServiceSetupDialog
             MLBL_InstallStatus.ForeColor = Color.DarkRed
             MLBL_RunStatus.Text = "Service is NOT running."
             MLBL_RunStatus.ForeColor = Color.DarkRed
+            End If
         End Try
     End Sub
 
@@ -124,6 +129,7 @@ Public Class ServiceSetupDialog
                 MLBL_InstallStatus.Text = "Service is NOT installed."
                 MLBL_InstallStatus.ForeColor = Color.DarkRed
             Finally
+                If ServiceExists(serviceName) Then
                 Inform(Color.DarkGreen, "Service installed successfully!")
                 MBTN_InstallService.Text = "UNINSTALL SERVICE"
                 MBTN_InstallService.Enabled = True
@@ -132,6 +138,7 @@ Public Class ServiceSetupDialog
                 MBTN_ServiceDataSave.Enabled = False
                 MLBL_InstallStatus.Text = "Service is installed."
                 MLBL_InstallStatus.ForeColor = Color.DarkGreen
+                End If
             End Try
         Else
             Try
@@ -140,6 +147,7 @@ Public Class ServiceSetupDialog
             Catch ex As Exception
                 Inform(Color.Red, "Error stopping and uninstalling service: " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace)
             Finally
+                If Not ServiceExists(serviceName) Then
                 Inform(Color.DarkGreen, "Service uninstalled successfully!")
                 MBTN_InstallService.Text = "INSTALL SERVICE"
                 MBTN_InstallService.Enabled = True
@@ -150,6 +158,7 @@ Public Class ServiceSetupDialog
                 MLBL_RunStatus.Text = "Service is NOT running."
                 MLBL_RunStatus.ForeColor = Color.DarkRed
                 MBTN_ServiceDataSave.Enabled = True
+                End If
             End Try
         End If
 
@@ -181,6 +190,7 @@ Public Class ServiceSetupDialog
             Catch ex As Exception
                 Inform(Color.Red, "Error starting service: " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace)
             Finally
+                If IsServiceRunning(MTB_ServiceName.Text) Then
                 MBTN_InstallService.Text = "UNINSTALL SERVICE"
                 MBTN_InstallService.Enabled = False
                 MBTN_RunService.Text = "STOP SERVICE"
@@ -189,6 +199,7 @@ Public Class ServiceSetupDialog
                 MLBL_InstallStatus.ForeColor = Color.DarkGreen
                 MLBL_RunStatus.Text = "Service is running."
                 MLBL_RunStatus.ForeColor = Color.DarkGreen
+                End If
             End Try
         ElseIf MBTN_RunService.Text = "STOP SERVICE" Then
             Inform(Color.Black, "Stopping service...")
@@ -197,6 +208,7 @@ Public Class ServiceSetupDialog
             Catch ex As Exception
                 Inform(Color.Red, "Error stopping service: " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace)
             Finally
+                If Not IsServiceRunning(MTB_ServiceName.Text) Then
                 Inform(Color.DarkGreen, "Service stopped successfully!")
                 MBTN_InstallService.Text = "UNINSTALL SERVICE"
                 MBTN_InstallService.Enabled = True
@@ -206,6 +218,7 @@ Public Class ServiceSetupDialog
                 MLBL_InstallStatus.ForeColor = Color.DarkGreen
                 MLBL_RunStatus.Text = "Service is NOT running."
                 MLBL_RunStatus.ForeColor = Color.DarkRed
+                End If
             End Try
         End If
 
@@ -280,7 +293,7 @@ Public Class ServiceSetupDialog
             Using serviceController As New ServiceController(serviceName)
                 If serviceController.Status = ServiceControllerStatus.Running Then
                     serviceController.[Stop]()
-                    serviceController.WaitForStatus(ServiceControllerStatus.Stopped)
+                    serviceController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                 End If
             End Using
         Catch ex As Exception

@@ -92,12 +92,12 @@ Public Class SettingsEmail
             End If
 
             ' Create the SMTP client configuration
-            Dim smtpClient As New SmtpClient(emailSettings.SmtpServerAddr, emailSettings.SmtpServerPort) With {
+            Using smtpClient As New SmtpClient(emailSettings.SmtpServerAddr, emailSettings.SmtpServerPort) With {
                 .Credentials = New NetworkCredential(emailSettings.Username, emailSettings.Password),
                 .EnableSsl = emailSettings.SSL
             }
             'Create the email message
-            Dim mailMessage As New MailMessage() With {
+            Using mailMessage As New MailMessage() With {
                 .From = New MailAddress(emailSettings.SenderEmail),
                 .Subject = subject,
                 .Body = body
@@ -108,6 +108,8 @@ Public Class SettingsEmail
 
             ' Send the email
             smtpClient.Send(mailMessage)
+            End Using
+            End Using
 
             MsgBox("Email report sent successfully.")
         Catch ex As Exception
@@ -258,16 +260,16 @@ Public Class SettingsEmail
 
             ' Inform user that settings were saved successfully
             MsgBox("Settings saved successfully.")
+            ' Only a complete save closes the dialog; after a validation message or a save error
+            ' it stays open with what was typed.
+            Me.Close()
         Catch ex As Exception
             MsgBox("XX Error saving settings: " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace)
-        Finally
-            ' Runs on every path out of the Try, so the dialog closes even after a validation
-            ' message or a save error.
-            Me.Close()
         End Try
     End Function
 
     Private Sub MBTN_Cancel_Click(sender As Object, e As EventArgs) Handles MBTN_Cancel.Click
+        REGStoreEmailServer?.Close()
         Me.Close()
     End Sub
 

@@ -90,10 +90,12 @@ Public Class TestDBconnDialog
             ' to "" here, so this reports a missing name.
             If DBname = "" Then
                 Inform(Color.Red, "No database name returned from the query")
+                Sqlconn1.Close()
                 Return False
             ElseIf DBname <> "" Then
                 If Tablename = "" Then
                     Inform(Color.Red, "No table name returned from the query")
+                    Sqlconn1.Close()
                     Return False
                 ElseIf Tablename <> "" Then
                     Dim query2 As String
@@ -133,11 +135,15 @@ Public Class TestDBconnDialog
 
     ''' <summary>
     ''' Errors are swallowed so a logging failure never aborts the test. The return value is always
-    ''' Nothing.
+    ''' Nothing. A call from the test's pool thread is run on the box's UI thread.
     ''' </summary>
     Function Inform(color As Color, Message As String) As Message
 
         Try
+            If RTB.InvokeRequired Then
+                RTB.Invoke(New Action(Sub() Inform(color, Message)))
+                Return Nothing
+            End If
             RTB.SelectionColor = color
             Call AppendBox(Me.RTB, Message)
         Catch ex As Exception
@@ -149,6 +155,8 @@ Public Class TestDBconnDialog
             ' Calls from the test thread are re-run on the UI thread through Invoke.
             If TB.InvokeRequired Then
                 TB.Invoke(New AppendBoxDelegate(AddressOf AppendBox), TB, txt)
+                ' The UI thread's call has moved the caret already.
+                Return
             Else
                 TB.AppendText(DateTime.Now.ToString(logDateFormat) & " | ")
                 TB.AppendText(txt & vbNewLine)
@@ -184,7 +192,7 @@ Public Class TestDBconnDialog
 
             Dim result1 As Boolean
             ' Runs on a pool thread so the dialog stays responsive while connecting. Inform is
-            ' therefore called off the UI thread.
+            ' therefore called off the UI thread and hands its lines to it.
             result1 = Await Task.Run(Function() RetrieveFromMSSQL())
 
             If result1 Then

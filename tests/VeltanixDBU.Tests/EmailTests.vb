@@ -77,6 +77,8 @@ Public Class EmailTests
         Fill(dialog)
         dialog.MTB_EmailServerPass.Text = ""
         Assert.Contains(TestEnv.WithDialogs(Sub() dialog.MBTN_Exit.PerformClick()), Function(b) b.Contains("Please enter the password."))
+        Assert.False(dialog.IsDisposed)
+        Assert.True(dialog.Visible)
         dialog.Dispose()
     End Sub
 

@@ -153,6 +153,17 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub RowMenuActsOnTheRowItWasOpenedOn()
+        main.MBTN_UpdateData.PerformClick()
+        RowOf("204567", "sl").Selected = True
+        GridMouse("OnCellMouseClick", 0, RowOf("1001234", "en").Index, MouseButtons.Right)
+        main.DGV_MainTBL.ContextMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Import").PerformClick()
+        Assert.Equal("15.07.2024", TestEnv.StoredValue("1001234", "en", "Version"))
+        Assert.Null(TestEnv.StoredValue("204567", "sl", "Version"))
+        Assert.Contains("Record id:1001234 imported successfully", main.RTB_MainLog.Text)
+    End Sub
+
+    <Fact>
     Public Sub RowUpdateRewritesAnOutdatedLabel()
         TestEnv.StoreLocal("33300001", "sl", "01.07.2024")
         main.MBTN_UpdateData.PerformClick()

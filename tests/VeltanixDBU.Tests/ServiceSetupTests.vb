@@ -129,5 +129,18 @@ Public Class ServiceSetupTests
         IO.File.Delete(record)
         dialog.MBTN_RunService.PerformClick()
         Assert.Contains("The service VeltanixDBUservice does not exist.", dialog.RTB.Text)
+        Assert.Equal("Service is NOT running.", dialog.MLBL_RunStatus.Text)
+        Assert.Equal("START SERVICE", dialog.MBTN_RunService.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AnInstallThatFailsLeavesTheServiceNotInstalled()
+        Registry.CurrentUser.OpenSubKey(TestEnv.Root & "\Settings\DBUpdater\", True).DeleteValue("ServiceUser")
+        Dim dialog = Open()
+        Assert.Contains(Click(dialog.MBTN_InstallService), Function(b) b.Contains("Error installing the service"))
+        Assert.False(IO.File.Exists(record))
+        Assert.DoesNotContain("Service installed successfully!", dialog.RTB.Text)
+        Assert.Equal("INSTALL SERVICE", dialog.MBTN_InstallService.Text)
+        Assert.Equal("Service is NOT installed.", dialog.MLBL_InstallStatus.Text)
     End Sub
 End Class

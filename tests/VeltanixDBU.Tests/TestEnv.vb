@@ -35,7 +35,7 @@ Public Module TestEnv
         WriteSettings()
         ClearProducts()
         Dim accounts = IO.Path.Combine(IO.Path.GetTempPath(), "veltanix-accounts-test.txt")
-        IO.File.WriteAllLines(accounts, {"svc:svc-pass", "admin:admin-pass"})
+        IO.File.WriteAllLines(accounts, {"TESTHOST\svc:svc-pass", "admin:admin-pass"})
         Environment.SetEnvironmentVariable("ACCOUNTS_FILE", accounts)
         strayBoxCloser = New Timer(AddressOf CloseStrayBoxes, Nothing, 2000, 2000)
         For Each type In {GetType(AlviLin.Main), GetType(AlviLin.SaveVeltanixData), GetType(IxbeNix.VeltanixDBUservice), GetType(IxbeNix.SaveVeltanixData)}

@@ -42,7 +42,8 @@ Public Class WizardTests
         Dim cases = {({"", "x"}, "Please enter a domain and username."),
                      ({"TESTHOST\svc", ""}, "Please enter a password."),
                      ({"svc", "svc-pass"}, "Invalid Domain\Username format."),
-                     ({"TESTHOST\svc", "wrong"}, "The credentials you entered are invalid.")}
+                     ({"TESTHOST\svc", "wrong"}, "The credentials you entered are invalid."),
+                     ({"TESTHOST\admin", "admin-pass"}, "The credentials you entered are invalid.")}
         For Each c In cases
             wizard.MTB_DomainUser.Text = c.Item1(0)
             wizard.MTB_UserPass.Text = c.Item1(1)
@@ -50,8 +51,8 @@ Public Class WizardTests
             Assert.Contains(boxes, Function(b) b.Contains(c.Item2))
             Assert.Equal("PAN_Setup1", Page())
         Next
-        wizard.MTB_DomainUser.Text = "TESTHOST\svc"
-        wizard.MTB_UserPass.Text = "svc-pass"
+        wizard.MTB_DomainUser.Text = Environment.MachineName & "\admin"
+        wizard.MTB_UserPass.Text = "admin-pass"
         Assert.Empty(Click(wizard.MBTN_Next1))
         Assert.Equal("PAN_Setup2", Page())
     End Sub
