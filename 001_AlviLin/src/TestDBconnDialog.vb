@@ -53,13 +53,13 @@ Public Class TestDBconnDialog
     Public Function RetrieveFromMSSQL() As Boolean
         Dim DBname As String
         Dim Tablename As String
+        Dim Sqlconn1 As SqlConnection
 
         Inform(Color.Black, "Connecting to MSSQL using connection string: " & HidePassword(_parameter1))
 
         Try
 
             Dim ConnectionString As String
-            Dim Sqlconn1 As SqlConnection
 
             ConnectionString = _parameter1
 
@@ -90,12 +90,10 @@ Public Class TestDBconnDialog
             ' to "" here, so this reports a missing name.
             If DBname = "" Then
                 Inform(Color.Red, "No database name returned from the query")
-                Sqlconn1.Close()
                 Return False
             ElseIf DBname <> "" Then
                 If Tablename = "" Then
                     Inform(Color.Red, "No table name returned from the query")
-                    Sqlconn1.Close()
                     Return False
                 ElseIf Tablename <> "" Then
                     Dim query2 As String
@@ -125,6 +123,9 @@ Public Class TestDBconnDialog
         Catch ex As Exception
             Inform(Color.Red, "NCE021ex" & ex.Message)
             Return False
+        Finally
+            ' Closing the connection also closes a reader left open by an error.
+            Sqlconn1?.Close()
         End Try
 
         ' If all went well, finish and return TRUE
