@@ -199,7 +199,7 @@ Public Class RecInfo
                                         Dim titleC As String = itemContains("title").ToString()
                                         Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
 
-                                        row("Contains") = If(row.IsNull("Contains"), "", row("Contains") & vbNewLine) & titleC.ToString() & " " & namesC.ToString()
+                                        AddLine(row, "Contains", titleC.ToString() & " " & namesC.ToString())
                                     Next
                                 End If
 
@@ -208,85 +208,85 @@ Public Class RecInfo
                                 ' space, e.g. ["X1","X2"] gives "X1 X2".
                                 For Each itemContains In productObject("H_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("H_Phrases") = If(row.IsNull("H_Phrases"), "", row("H_Phrases") & vbNewLine) & namesC.ToString()
+                                    AddLine(row, "H_Phrases", namesC.ToString())
                                 Next
 
                                 For Each itemContains In productObject("EUH_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("EUH_Phrases") = If(row.IsNull("EUH_Phrases"), "", row("EUH_Phrases") & vbNewLine) & namesC.ToString()
+                                    AddLine(row, "EUH_Phrases", namesC.ToString())
                                 Next
 
                                 For Each itemContains In productObject("P_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("P_Phrases") = If(row.IsNull("P_Phrases"), "", row("P_Phrases") & vbNewLine) & namesC.ToString()
+                                    AddLine(row, "P_Phrases", namesC.ToString())
                                 Next
 
                                 For Each itemContains In productObject("O_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("O_Phrases") = If(row.IsNull("O_Phrases"), "", row("O_Phrases") & vbNewLine) & namesC.ToString()
+                                    AddLine(row, "O_Phrases", namesC.ToString())
                                 Next
 
                                 For Each itemContains In productObject("PPP_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("PPP_Phrases") = If(row.IsNull("PPP_Phrases"), "", row("PPP_Phrases") & vbNewLine) & namesC.ToString()
+                                    AddLine(row, "PPP_Phrases", namesC.ToString())
                                 Next
 
                                 ' Each link's url on a line of its own.
                                 For Each itemLink In productObject("Links")
-                                    row("Links") = If(row.IsNull("Links"), "", row("Links") & vbNewLine) & itemLink("url").ToString()
+                                    AddLine(row, "Links", itemLink("url").ToString())
                                 Next
 
                                 For Each itemContains In productObject("Storage")
                                     Dim titleC As String = itemContains("title").ToString()
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("Storage") = If(row.IsNull("Storage"), "", row("Storage") & vbNewLine) & titleC.ToString() & " " & namesC.ToString()
+                                    AddLine(row, "Storage", titleC.ToString() & " " & namesC.ToString())
                                 Next
 
                                 For Each itemContains In productObject("Usage")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("Usage") = If(row.IsNull("Usage"), "", row("Usage") & vbNewLine) & namesC.ToString()
+                                    AddLine(row, "Usage", namesC.ToString())
                                 Next
 
                                 For Each itemContains In productObject("UsageAgainst")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("UsageAgainst") = If(row.IsNull("UsageAgainst"), "", row("UsageAgainst") & vbNewLine) & namesC
+                                    AddLine(row, "UsageAgainst", namesC)
                                 Next
 
                                 For Each itemContains In productObject("voc")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("voc") = If(row.IsNull("voc"), "", row("voc") & vbNewLine) & namesC
+                                    AddLine(row, "voc", namesC)
                                 Next
 
                                 For Each itemContains In productObject("MandatoryText")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("MandatoryText") = If(row.IsNull("MandatoryText"), "", row("MandatoryText") & vbNewLine) & namesC
+                                    AddLine(row, "MandatoryText", namesC)
                                 Next
 
                                 ' The Label* and DetergentsRegulation fields join names with ", ",
                                 ' not a space.
                                 For Each itemContains In productObject("LabelDescription")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelDescription") = If(row.IsNull("LabelDescription"), "", row("LabelDescription") & vbNewLine) & namesC
+                                    AddLine(row, "LabelDescription", namesC)
                                 Next
 
                                 For Each itemContains In productObject("LabelInstruction")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelInstruction") = If(row.IsNull("LabelInstruction"), "", row("LabelInstruction") & vbNewLine) & namesC
+                                    AddLine(row, "LabelInstruction", namesC)
                                 Next
 
                                 For Each itemContains In productObject("LabelAdditionalInformation")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelAdditionalInformation") = If(row.IsNull("LabelAdditionalInformation"), "", row("LabelAdditionalInformation") & vbNewLine) & namesC
+                                    AddLine(row, "LabelAdditionalInformation", namesC)
                                 Next
 
                                 For Each itemContains In productObject("LabelExpirationDate")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("LabelExpirationDate") = If(row.IsNull("LabelExpirationDate"), "", row("LabelExpirationDate") & vbNewLine) & namesC
+                                    AddLine(row, "LabelExpirationDate", namesC)
                                 Next
 
                                 For Each itemContains In productObject("DetergentsRegulation")
                                     Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
-                                    row("DetergentsRegulation") = If(row.IsNull("DetergentsRegulation"), "", row("DetergentsRegulation") & vbNewLine) & namesC
+                                    AddLine(row, "DetergentsRegulation", namesC)
                                 Next
 
                                 ' The JObject indexer is case-sensitive, so "UN_NUmber" must match
@@ -312,7 +312,7 @@ Public Class RecInfo
                                 ' Optional key. Each signal word's name on a line of its own.
                                 If productObject("SignalWords") IsNot Nothing Then
                                     For Each pic In productObject("SignalWords")
-                                        row("SignalWords") = If(row.IsNull("SignalWords"), "", row("SignalWords") & vbNewLine) & pic("name").ToString()
+                                        AddLine(row, "SignalWords", pic("name").ToString())
                                     Next
                                 End If
 
@@ -416,6 +416,13 @@ Public Class RecInfo
         End If
 
     End Function
+
+    ''' <summary>
+    ''' Adds one entry of an array to its column, on a line of its own after the entries before it.
+    ''' </summary>
+    Private Shared Sub AddLine(row As DataRow, column As String, text As String)
+        row(column) = If(row.IsNull(column), "", row(column) & vbNewLine) & text
+    End Sub
 
     Delegate Sub AppendBoxDelegate(ByVal TB As RichTextBox, ByVal txt As String)
 
