@@ -157,8 +157,8 @@ Public Class InstallREG
     Private Sub MBTN_TestDB_Click(sender As Object, e As EventArgs) Handles MBTN_TestDB.Click
         ' These values go only to the test dialog; MBTN_Next3DB_Click is what stores them.
         Dim testDialog As New TestDBconnDialog()
-        testDialog.Parameter = MCB_DBtype.Text
-        testDialog.Parameter1 = MTB_ConnString.Text
+        testDialog.DatabaseType = MCB_DBtype.Text
+        testDialog.DatabaseConnString = MTB_ConnString.Text
         testDialog.ShowDialog()
     End Sub
     Private Sub MBTN_TestLOC_Click(sender As Object, e As EventArgs) Handles MBTN_TestLOC.Click

@@ -52,7 +52,7 @@ Public Class Main
     ''' The URL already ends with "?", so queryString must be the bare parameter list.
     ''' </summary>
     Dim apiUrl As String = "https://my.veltanix.net/api/v1/reports/product/search?"
-    Private VeltanixPruducts As Newtonsoft.Json.Linq.JArray
+    Private VeltanixProducts As Newtonsoft.Json.Linq.JArray
     Dim queryString As String
     Dim INC_ProductID As String
     Dim INC_Language As String
@@ -234,14 +234,14 @@ Public Class Main
             ' JArray for ProcData. After a failed request ExecuteHttpGetRequest returns "", which
             ' becomes "[]". ProcData still runs on that, lists nothing and disables both bulk
             ' buttons. The error text from a non-success status is not JSON, so parsing throws.
-            ' VeltanixPruducts then keeps the previous response, and the filter checkboxes keep
+            ' VeltanixProducts then keeps the previous response, and the filter checkboxes keep
             ' redrawing it.
             Retdata = "[" & Retdata & "]"
 
-            VeltanixPruducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(Retdata.ToString), JArray)
+            VeltanixProducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(Retdata.ToString), JArray)
 
-            If Not VeltanixPruducts Is Nothing Then
-                ProcData(VeltanixPruducts)
+            If Not VeltanixProducts Is Nothing Then
+                ProcData(VeltanixProducts)
             End If
         Catch ex As Exception
             Me.Inform(Color.Red, "ERROR 88: " & ex.Message)
@@ -275,23 +275,23 @@ Public Class Main
     ''' local storage each time.
     ''' </summary>
     Private Sub MCB_Done_CheckedChanged(sender As Object, e As EventArgs) Handles MCB_Done.CheckedChanged
-        If Not VeltanixPruducts Is Nothing Then
+        If Not VeltanixProducts Is Nothing Then
             DGV_MainTBL.Columns.Clear()
-            ProcData(VeltanixPruducts)
+            ProcData(VeltanixProducts)
         End If
     End Sub
 
     Private Sub MCB_Update_CheckedChanged(sender As Object, e As EventArgs) Handles MCB_Update.CheckedChanged
-        If Not VeltanixPruducts Is Nothing Then
+        If Not VeltanixProducts Is Nothing Then
             DGV_MainTBL.Columns.Clear()
-            ProcData(VeltanixPruducts)
+            ProcData(VeltanixProducts)
         End If
     End Sub
 
     Private Sub MCB_Import_CheckedChanged(sender As Object, e As EventArgs) Handles MCB_Import.CheckedChanged
-        If Not VeltanixPruducts Is Nothing Then
+        If Not VeltanixProducts Is Nothing Then
             DGV_MainTBL.Columns.Clear()
-            ProcData(VeltanixPruducts)
+            ProcData(VeltanixProducts)
         End If
     End Sub
     ''' <summary>
@@ -829,7 +829,7 @@ Public Class Main
         End If
     End Sub
 
-    Private Sub MetroButton2_Click(sender As Object, e As EventArgs) Handles MBTN_UpdateAll.Click
+    Private Sub MBTN_UpdateAll_Click(sender As Object, e As EventArgs) Handles MBTN_UpdateAll.Click
         ProcessAllRecords()
     End Sub
     Private Sub MBTN_Reset_Click(sender As Object, e As EventArgs)

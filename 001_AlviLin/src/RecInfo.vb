@@ -10,7 +10,7 @@ Imports Newtonsoft.Json.Linq
 
 Public Class RecInfo
 
-    Dim _productCodelValue As String
+    Dim _productCodeValue As String
     Dim _productName As String
     Dim _dateCreatedValue As Date
     Dim _versionRemoteValue As String
@@ -18,7 +18,7 @@ Public Class RecInfo
     Dim _versionLocalValue As String
     Dim _dateLocalValue As String
     Dim _lang_codeValue As String
-    Dim VeltanixPruducts As Newtonsoft.Json.Linq.JArray
+    Dim VeltanixProducts As Newtonsoft.Json.Linq.JArray
     Dim logDateFormat As String = "dd.MM.yyyy HH:mm:ss"
     ''' <summary>
     ''' Opened once, when the form is built. If the key is absent this stays Nothing and GetLangCode
@@ -51,7 +51,7 @@ Public Class RecInfo
 
         InitializeComponent()
 
-        _productCodelValue = productCode
+        _productCodeValue = productCode
         _productName = productName
         _dateCreatedValue = dateCreated
         _versionRemoteValue = versionRemote
@@ -99,12 +99,12 @@ Public Class RecInfo
         Dim Name As String
 
         ' Without a product code, nothing is queried and the version labels below stay empty.
-        If _productCodelValue IsNot Nothing Then
+        If _productCodeValue IsNot Nothing Then
             ' Without a language code the query is skipped, but the labels are still filled and
             ' the title gets Name, which is still Nothing.
             If _lang_codeValue IsNot Nothing Then
                 'Get values for query
-                QueryCode = _productCodelValue
+                QueryCode = _productCodeValue
                 QueryLang = _lang_codeValue
                 ' QueryCode is an Integer, so the product code must be numeric and loses leading
                 ' zeros. For example, "00123" with "en" gives
@@ -122,10 +122,10 @@ Public Class RecInfo
                     responseContent = "[" & responseContent & "]"
 
                     'Deserialize json do array
-                    VeltanixPruducts = TryCast(JsonConvert.DeserializeObject(responseContent.ToString()), JArray)
+                    VeltanixProducts = TryCast(JsonConvert.DeserializeObject(responseContent.ToString()), JArray)
 
                     'Check if object is not null
-                    If VeltanixPruducts IsNot Nothing Then
+                    If VeltanixProducts IsNot Nothing Then
 
                         ' Create a DataTable to hold the flattened data
                         Dim dataTable As New DataTable()
@@ -171,7 +171,7 @@ Public Class RecInfo
                         dataTable.Columns.Add("warnings.linkEntity")
 
                         ' Loop through the JSON data and add rows to the DataTable
-                        For Each record As JObject In VeltanixPruducts
+                        For Each record As JObject In VeltanixProducts
 
                             Dim row As DataRow = dataTable.NewRow()
 
@@ -318,7 +318,7 @@ Public Class RecInfo
 
                             End If
 
-                            For Each item As JObject In VeltanixPruducts
+                            For Each item As JObject In VeltanixProducts
 
                                 Dim warningObject As JObject = TryCast(item("warning"), JObject)
 
@@ -503,7 +503,7 @@ Public Class RecInfo
     Private Sub MBTN_UpdateAll_Click(sender As Object, e As EventArgs) Handles MBTN_UpdateAll.Click
         ' Close without setting DialogResult makes a modal dialog return Cancel. Callers therefore
         ' see Cancel after import but OK after Exit.
-        SaveVeltanixData.LabelModel(_productCodelValue, _lang_codeValue, _revisionDateValue.ToString("dd.MM.yyyy"))
+        SaveVeltanixData.LabelModel(_productCodeValue, _lang_codeValue, _revisionDateValue.ToString("dd.MM.yyyy"))
         Me.Close()
     End Sub
 

@@ -17,7 +17,7 @@ Public Class SaveVeltanixData
     ''' This is Shared, so it keeps the last parsed response between calls and every call replaces
     ''' it. The warning scan at the end of each product reads this field, not a local copy.
     ''' </summary>
-    Private Shared VeltanixPruducts As JArray
+    Private Shared VeltanixProducts As JArray
     ''' <summary>
     ''' This key is opened once, read-only, when the type is first used, and stays open afterwards.
     ''' It is Nothing when the key does not exist, and in that case GetLangCode returns "sl" for
@@ -55,8 +55,8 @@ Public Class SaveVeltanixData
             ' becomes "[]", which produces no rows and saves nothing without logging anything. The
             ' error text returned for a non-success status is not JSON, so parsing it throws and
             ' the handler at the end of this method logs it.
-            VeltanixPruducts = TryCast(JsonConvert.DeserializeObject(("[" & ExecuteHttpGetRequest(apiUrl, queryString, APIKey) & "]").ToString), JArray)
-            If VeltanixPruducts IsNot Nothing Then
+            VeltanixProducts = TryCast(JsonConvert.DeserializeObject(("[" & ExecuteHttpGetRequest(apiUrl, queryString, APIKey) & "]").ToString), JArray)
+            If VeltanixProducts IsNot Nothing Then
                 dt.Columns.Add("UFI_Number")
                 dt.Columns.Add("ProductCode")
                 dt.Columns.Add("ProductCodeDetail")
@@ -122,7 +122,7 @@ Public Class SaveVeltanixData
 
                 ' Each element is cast to JObject, so an element that is a plain value throws
                 ' InvalidCastException and ends the call in the outer handler.
-                For Each product As JObject In VeltanixPruducts
+                For Each product As JObject In VeltanixProducts
                     Dim productRow As DataRow = dt.NewRow
                     ' A top-level element without a "product" object still becomes a row, holding
                     ' only the warning, Version, Lang and lang_code. Its ProductCode is DBNull,
@@ -321,7 +321,7 @@ Public Class SaveVeltanixData
                     ' This scans the whole top-level array, not just the current product. Every
                     ' row gets the same warning, taken from the last element that has a "warning"
                     ' object. Rows keep DBNull here when no element has one.
-                    For Each warning As JObject In VeltanixPruducts
+                    For Each warning As JObject In VeltanixProducts
                         Dim warningDetail As JObject = TryCast(warning("warning"), JObject)
                         If warningDetail IsNot Nothing Then
                             Dim warningsCode As String = warningDetail("code").ToString

@@ -7,35 +7,34 @@ Public Class TestDBconnDialog
     Private DBconnString As String
     Public Delegate Sub AppendBoxDelegate(ByVal TB As RichTextBox, ByVal txt As String)
     Private logDateFormat As String = "dd.MM.yyyy HH:mm:ss"
-    Private _parameter As String
+    Private _databaseType As String
 
-    Private _parameter1 As String
+    Private _databaseConnString As String
 
-    Public Property Parameter() As String
+    Public Property DatabaseType() As String
         Get
-            Return _parameter
+            Return _databaseType
         End Get
         Set(ByVal value As String)
-            _parameter = value
+            _databaseType = value
         End Set
     End Property
 
-    Public Property Parameter1() As String
+    Public Property DatabaseConnString() As String
         Get
-            Return _parameter1
+            Return _databaseConnString
         End Get
         Set(ByVal value As String)
-            _parameter1 = value
+            _databaseConnString = value
         End Set
     End Property
 
     Private Sub TestDBconnDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         RTB.Clear()
 
-        ' Parameter must hold the database type and Parameter1 the connection string before the
-        ' form loads.
-        DBtype = _parameter
-        DBconnString = _parameter1
+        ' DatabaseType and DatabaseConnString must be set before the form loads.
+        DBtype = _databaseType
+        DBconnString = _databaseConnString
     End Sub
 
     Private Function HidePassword(ByVal connString As String) As String
@@ -55,13 +54,13 @@ Public Class TestDBconnDialog
         Dim Tablename As String
         Dim Sqlconn1 As SqlConnection
 
-        Inform(Color.Black, "Connecting to MSSQL using connection string: " & HidePassword(_parameter1))
+        Inform(Color.Black, "Connecting to MSSQL using connection string: " & HidePassword(_databaseConnString))
 
         Try
 
             Dim ConnectionString As String
 
-            ConnectionString = _parameter1
+            ConnectionString = _databaseConnString
 
             Sqlconn1 = New SqlConnection(ConnectionString)
             Sqlconn1.Open()

@@ -11,7 +11,7 @@ Public Class SaveVeltanixData
     ''' Shared between calls. Each call to LabelModel overwrites it, and the product loop reads from
     ''' it.
     ''' </summary>
-    Private Shared VeltanixPruducts As JArray
+    Private Shared VeltanixProducts As JArray
     ''' <summary>
     ''' Shared between calls. It is kept so that the deserialization warning can quote the query
     ''' that produced the response.
@@ -47,16 +47,16 @@ Public Class SaveVeltanixData
             Dim correctedJSON As String = "[" & response & "]"
             Try
                 ' TryCast yields Nothing if the parsed value is not an array.
-                VeltanixPruducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(correctedJSON.ToString), JArray)
+                VeltanixProducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(correctedJSON.ToString), JArray)
             Catch ex As Exception
                 ' The previous call's products must not be stored again under this call's codes.
-                VeltanixPruducts = Nothing
+                VeltanixProducts = Nothing
                 EventLog.WriteEntry("VeltanixDBUService", "Error while deserializing JSON response." & vbNewLine & "Error message: " & ex.Message & vbNewLine &
                                                           "Query string: " & queryString, EventLogEntryType.Warning)
             End Try
             ' Column names match the DataRow keys used below, the SQL column names, and the
             ' registry value names. Renaming one means renaming it in all four places.
-            If VeltanixPruducts IsNot Nothing Then
+            If VeltanixProducts IsNot Nothing Then
 
                 dataTable.Columns.Add("UFI_Number")
                 dataTable.Columns.Add("ProductCode")
@@ -127,7 +127,7 @@ Public Class SaveVeltanixData
 
                 ' Every array element must be a JObject, or the For Each cast throws and the outer
                 ' Catch ends the whole call.
-                For Each veltanixProduct As JObject In VeltanixPruducts
+                For Each veltanixProduct As JObject In VeltanixProducts
                     ' Any column not set below stays DBNull. ToString turns that into "" in the
                     ' storage loop, while the INSERT sends it to SQL Server as NULL.
                     Dim veltanixProductRow As DataRow = dataTable.NewRow()
@@ -326,7 +326,7 @@ Public Class SaveVeltanixData
                         End If
                     End If
 
-                    For Each warningProduct As JObject In VeltanixPruducts
+                    For Each warningProduct As JObject In VeltanixProducts
                         Dim warnings As JObject = TryCast(warningProduct("warning"), JObject)
                         ' If a warning object is present, its code, message and linkEntity keys
                         ' must all exist.

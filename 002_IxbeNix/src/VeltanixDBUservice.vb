@@ -36,7 +36,7 @@ Public Class VeltanixDBUservice
     Public Shared LocalRegSettingsEmailReporting As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Settings\EmailReport\")
     Public Shared LocalRegSettingsLogging As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Settings\Logging\")
     Public Shared LocalRegProducts As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VeltanixDBU\Products\")
-    Private Shared VeltanixPruducts As JArray
+    Private Shared VeltanixProducts As JArray
     Public Shared REGSettingsAPIKey As String
     Public Shared REGSettingsStorType As String
     Public Shared REGSettingsDBname As String
