@@ -238,7 +238,7 @@ Public Class Main
             ' redrawing it.
             Retdata = "[" & Retdata & "]"
 
-            VeltanixProducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(Retdata.ToString), JArray)
+            VeltanixProducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(Retdata), JArray)
 
             If Not VeltanixProducts Is Nothing Then
                 ProcData(VeltanixProducts)
@@ -304,9 +304,7 @@ Public Class Main
         Me.Inform(Color.Black, "Connecting to local DB ...")
         Try
 
-            Dim _connectionToChemiuData As String
-            _connectionToChemiuData = REGSettingsDBserverConnString
-            Using conToChemiuData As New SqlConnection(_connectionToChemiuData)
+            Using conToChemiuData As New SqlConnection(REGSettingsDBserverConnString)
             conToChemiuData.Open()
             ' The database name is bracket-quoted with any "]" doubled, so a name a]b becomes
             ' [a]]b]. The schema dbo and the table VeltanixData are fixed.
@@ -849,9 +847,7 @@ Public Class Main
         DBdata.Clear()
 
         Try
-            Dim _connectionToChemiuData As String
-            _connectionToChemiuData = REGSettingsDBserverConnString
-            Using conToChemiuData As New SqlConnection(_connectionToChemiuData)
+            Using conToChemiuData As New SqlConnection(REGSettingsDBserverConnString)
             conToChemiuData.Open()
             Dim selectCommand = New SqlCommand("SELECT * FROM [" + Replace(REGSettingsDBname, "]", "]]") + "].[dbo].[VeltanixData]", conToChemiuData)
             Dim selectAdapter As New SqlDataAdapter(selectCommand)

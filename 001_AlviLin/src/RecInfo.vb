@@ -122,7 +122,7 @@ Public Class RecInfo
                     responseContent = "[" & responseContent & "]"
 
                     'Deserialize json do array
-                    VeltanixProducts = TryCast(JsonConvert.DeserializeObject(responseContent.ToString()), JArray)
+                    VeltanixProducts = TryCast(JsonConvert.DeserializeObject(responseContent), JArray)
 
                     'Check if object is not null
                     If VeltanixProducts IsNot Nothing Then
@@ -199,7 +199,7 @@ Public Class RecInfo
                                         Dim titleC As String = itemContains("title").ToString()
                                         Dim namesC As String = String.Join(", ", itemContains("names").Select(Function(n) n.ToString()))
 
-                                        AddLine(row, "Contains", titleC.ToString() & " " & namesC.ToString())
+                                        AddLine(row, "Contains", titleC & " " & namesC)
                                     Next
                                 End If
 
@@ -208,27 +208,27 @@ Public Class RecInfo
                                 ' space, e.g. ["X1","X2"] gives "X1 X2".
                                 For Each itemContains In productObject("H_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    AddLine(row, "H_Phrases", namesC.ToString())
+                                    AddLine(row, "H_Phrases", namesC)
                                 Next
 
                                 For Each itemContains In productObject("EUH_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    AddLine(row, "EUH_Phrases", namesC.ToString())
+                                    AddLine(row, "EUH_Phrases", namesC)
                                 Next
 
                                 For Each itemContains In productObject("P_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    AddLine(row, "P_Phrases", namesC.ToString())
+                                    AddLine(row, "P_Phrases", namesC)
                                 Next
 
                                 For Each itemContains In productObject("O_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    AddLine(row, "O_Phrases", namesC.ToString())
+                                    AddLine(row, "O_Phrases", namesC)
                                 Next
 
                                 For Each itemContains In productObject("PPP_Phrases")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    AddLine(row, "PPP_Phrases", namesC.ToString())
+                                    AddLine(row, "PPP_Phrases", namesC)
                                 Next
 
                                 ' Each link's url on a line of its own.
@@ -239,12 +239,12 @@ Public Class RecInfo
                                 For Each itemContains In productObject("Storage")
                                     Dim titleC As String = itemContains("title").ToString()
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    AddLine(row, "Storage", titleC.ToString() & " " & namesC.ToString())
+                                    AddLine(row, "Storage", titleC & " " & namesC)
                                 Next
 
                                 For Each itemContains In productObject("Usage")
                                     Dim namesC As String = String.Join(" ", itemContains("names").Select(Function(n) n.ToString()))
-                                    AddLine(row, "Usage", namesC.ToString())
+                                    AddLine(row, "Usage", namesC)
                                 Next
 
                                 For Each itemContains In productObject("UsageAgainst")

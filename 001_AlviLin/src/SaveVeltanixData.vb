@@ -55,7 +55,7 @@ Public Class SaveVeltanixData
             ' becomes "[]", which produces no rows and saves nothing without logging anything. The
             ' error text returned for a non-success status is not JSON, so parsing it throws and
             ' the handler at the end of this method logs it.
-            VeltanixProducts = TryCast(JsonConvert.DeserializeObject(("[" & ExecuteHttpGetRequest(apiUrl, queryString, APIKey) & "]").ToString), JArray)
+            VeltanixProducts = TryCast(JsonConvert.DeserializeObject("[" & ExecuteHttpGetRequest(apiUrl, queryString, APIKey) & "]"), JArray)
             If VeltanixProducts IsNot Nothing Then
                 dt.Columns.Add("UFI_Number")
                 dt.Columns.Add("ProductCode")
@@ -150,43 +150,43 @@ Public Class SaveVeltanixData
                             ' Consumers that split these strings depend on these separators. A
                             ' missing "names" key makes Select throw on Nothing.
                             Dim containsNames As String = String.Join(", ", value("names").Select(Function(n) n.ToString()))
-                            productRow("Contains.title") = containsTitle.ToString
-                            productRow("Contains.names") = containsNames.ToString
+                            productRow("Contains.title") = containsTitle
+                            productRow("Contains.names") = containsNames
                         Next
 
                         For Each value As JToken In productDetail("H_Phrases")
                             Dim hTitle As String = value("title").ToString
                             Dim hNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("H_Phrases.title") = hTitle.ToString
-                            productRow("H_Phrases.names") = hNames.ToString
+                            productRow("H_Phrases.title") = hTitle
+                            productRow("H_Phrases.names") = hNames
                         Next
 
                         For Each value As JToken In productDetail("EUH_Phrases")
                             Dim euhTitle As String = value("title").ToString
                             Dim euhNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("EUH_Phrases.title") = euhTitle.ToString
-                            productRow("EUH_Phrases.names") = euhNames.ToString
+                            productRow("EUH_Phrases.title") = euhTitle
+                            productRow("EUH_Phrases.names") = euhNames
                         Next
 
                         For Each value As JToken In productDetail("P_Phrases")
                             Dim pTitle As String = value("title").ToString
                             Dim pNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("P_Phrases.title") = pTitle.ToString
-                            productRow("P_Phrases.names") = pNames.ToString
+                            productRow("P_Phrases.title") = pTitle
+                            productRow("P_Phrases.names") = pNames
                         Next
 
                         For Each value As JToken In productDetail("O_Phrases")
                             Dim oTitle As String = value("title").ToString
                             Dim oNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("O_Phrases.title") = oTitle.ToString
-                            productRow("O_Phrases.names") = oNames.ToString
+                            productRow("O_Phrases.title") = oTitle
+                            productRow("O_Phrases.names") = oNames
                         Next
 
                         For Each value As JToken In productDetail("PPP_Phrases")
                             Dim pppTitle As String = value("title").ToString
                             Dim pppNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("PPP_Phrases.title") = pppTitle.ToString
-                            productRow("PPP_Phrases.names") = pppNames.ToString
+                            productRow("PPP_Phrases.title") = pppTitle
+                            productRow("PPP_Phrases.names") = pppNames
                         Next
 
                         For Each value As JToken In productDetail("Links")
@@ -197,8 +197,8 @@ Public Class SaveVeltanixData
                         For Each value As JToken In productDetail("Storage")
                             Dim storageTitle As String = value("title").ToString
                             Dim storageNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("Storage.title") = storageTitle.ToString
-                            productRow("Storage.names") = storageNames.ToString
+                            productRow("Storage.title") = storageTitle
+                            productRow("Storage.names") = storageNames
                         Next
 
                         For Each value As JToken In productDetail("Usage")
@@ -209,64 +209,64 @@ Public Class SaveVeltanixData
                             ' This is done only for Usage.names; the other fields keep their line
                             ' breaks.
                             usageNames = System.Text.RegularExpressions.Regex.Replace(usageNames, "\s+", " ")
-                            productRow("Usage.title") = usageTitle.ToString
-                            productRow("Usage.names") = usageNames.ToString
+                            productRow("Usage.title") = usageTitle
+                            productRow("Usage.names") = usageNames
                         Next
 
                         For Each value As JToken In productDetail("UsageAgainst")
                             Dim usageAgainstTitle As String = value("title").ToString
                             Dim usageAgainstNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("UsageAgainst.title") = usageAgainstTitle.ToString
+                            productRow("UsageAgainst.title") = usageAgainstTitle
                             productRow("UsageAgainst.names") = usageAgainstNames
                         Next
 
                         For Each value As JToken In productDetail("voc")
                             Dim vocTitle As String = value("title").ToString
                             Dim vocNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("voc.title") = vocTitle.ToString
-                            productRow("voc.names") = vocNames.ToString
+                            productRow("voc.title") = vocTitle
+                            productRow("voc.names") = vocNames
                         Next
 
                         For Each value As JToken In productDetail("MandatoryText")
                             Dim mandatoryTitle As String = value("title").ToString
                             Dim mandatoryNames As String = String.Join(" ", value("names").Select(Function(n) n.ToString()))
-                            productRow("MandatoryText.title") = mandatoryTitle.ToString
-                            productRow("MandatoryText.names") = mandatoryNames.ToString
+                            productRow("MandatoryText.title") = mandatoryTitle
+                            productRow("MandatoryText.names") = mandatoryNames
                         Next
 
                         For Each value As JToken In productDetail("LabelDescription")
                             Dim labelDescriptionTitle As String = value("title").ToString
                             Dim labelDescriptionNames As String = String.Join(", ", value("names").Select(Function(n) n.ToString()))
-                            productRow("LabelDescription.title") = labelDescriptionTitle.ToString
-                            productRow("LabelDescription.names") = labelDescriptionNames.ToString
+                            productRow("LabelDescription.title") = labelDescriptionTitle
+                            productRow("LabelDescription.names") = labelDescriptionNames
                         Next
 
                         For Each value As JToken In productDetail("LabelInstruction")
                             Dim labelInstructionTitle As String = value("title").ToString
                             Dim labelInstructionNames As String = String.Join(", ", value("names").Select(Function(n) n.ToString()))
-                            productRow("LabelInstruction.title") = labelInstructionTitle.ToString
-                            productRow("LabelInstruction.names") = labelInstructionNames.ToString
+                            productRow("LabelInstruction.title") = labelInstructionTitle
+                            productRow("LabelInstruction.names") = labelInstructionNames
                         Next
 
                         For Each value As JToken In productDetail("LabelAdditionalInformation")
                             Dim labelAdditionalInformationTitle As String = value("title").ToString
                             Dim labelAdditionalInformationNames As String = String.Join(", ", value("names").Select(Function(n) n.ToString()))
-                            productRow("LabelAdditionalInformation.title") = labelAdditionalInformationTitle.ToString
-                            productRow("LabelAdditionalInformation.names") = labelAdditionalInformationNames.ToString
+                            productRow("LabelAdditionalInformation.title") = labelAdditionalInformationTitle
+                            productRow("LabelAdditionalInformation.names") = labelAdditionalInformationNames
                         Next
 
                         For Each value As JToken In productDetail("LabelExpirationDate")
                             Dim labelExpirationDateTitle As String = value("title").ToString
                             Dim labelExpirationDateNames As String = String.Join(", ", value("names").Select(Function(n) n.ToString()))
-                            productRow("LabelExpirationDate.title") = labelExpirationDateTitle.ToString
-                            productRow("LabelExpirationDate.names") = labelExpirationDateNames.ToString
+                            productRow("LabelExpirationDate.title") = labelExpirationDateTitle
+                            productRow("LabelExpirationDate.names") = labelExpirationDateNames
                         Next
 
                         For Each value As JToken In productDetail("DetergentsRegulation")
                             Dim detergentsRegulationTitle As String = value("title").ToString
                             Dim detergentsRegulationNames As String = String.Join(", ", value("names").Select(Function(n) n.ToString()))
-                            productRow("DetergentsRegulation.title") = detergentsRegulationTitle.ToString
-                            productRow("DetergentsRegulation.names") = detergentsRegulationNames.ToString
+                            productRow("DetergentsRegulation.title") = detergentsRegulationTitle
+                            productRow("DetergentsRegulation.names") = detergentsRegulationNames
                         Next
 
                         If TypeOf productDetail("Supplier") Is JObject Then

@@ -228,7 +228,7 @@ Public Class ServiceSetupDialog
     End Sub
 
     Private Function ServiceExists(serviceName As String) As Boolean
-        Return Enumerable.Any(Of ServiceController)(ServiceController.GetServices(), Function(s) s.ServiceName = serviceName)
+        Return ServiceController.GetServices().Any(Function(s) s.ServiceName = serviceName)
     End Function
 
     Private Function IsServiceRunning(serviceName As String) As Boolean

@@ -47,7 +47,7 @@ Public Class SaveVeltanixData
             Dim correctedJSON As String = "[" & response & "]"
             Try
                 ' TryCast yields Nothing if the parsed value is not an array.
-                VeltanixProducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(correctedJSON.ToString), JArray)
+                VeltanixProducts = TryCast(Newtonsoft.Json.JsonConvert.DeserializeObject(correctedJSON), JArray)
             Catch ex As Exception
                 ' The previous call's products must not be stored again under this call's codes.
                 VeltanixProducts = Nothing
@@ -155,8 +155,8 @@ Public Class SaveVeltanixData
                             ' "a, b". Most phrase groups below use a single space instead.
                             Dim names As String = String.Join(", ", contains("names").Select(Function(n) n.ToString()))
                             ' Assign values to properties
-                            veltanixProductRow("Contains.title") = title.ToString()
-                            veltanixProductRow("Contains.names") = names.ToString()
+                            veltanixProductRow("Contains.title") = title
+                            veltanixProductRow("Contains.names") = names
                         Next
 
                         ' Only the last H_Phrases entry survives. Its names are space-joined, so
@@ -164,36 +164,36 @@ Public Class SaveVeltanixData
                         For Each H_Phrases In ProductDetails("H_Phrases")
                             Dim title As String = H_Phrases("title").ToString()
                             Dim names As String = String.Join(" ", H_Phrases("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("H_Phrases.title") = title.ToString()
-                            veltanixProductRow("H_Phrases.names") = names.ToString()
+                            veltanixProductRow("H_Phrases.title") = title
+                            veltanixProductRow("H_Phrases.names") = names
                         Next
 
                         For Each EUH_Phrases In ProductDetails("EUH_Phrases")
                             Dim title As String = EUH_Phrases("title").ToString()
                             Dim names As String = String.Join(" ", EUH_Phrases("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("EUH_Phrases.title") = title.ToString()
-                            veltanixProductRow("EUH_Phrases.names") = names.ToString()
+                            veltanixProductRow("EUH_Phrases.title") = title
+                            veltanixProductRow("EUH_Phrases.names") = names
                         Next
 
                         For Each P_Phrases In ProductDetails("P_Phrases")
                             Dim title As String = P_Phrases("title").ToString()
                             Dim names As String = String.Join(" ", P_Phrases("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("P_Phrases.title") = title.ToString()
-                            veltanixProductRow("P_Phrases.names") = names.ToString()
+                            veltanixProductRow("P_Phrases.title") = title
+                            veltanixProductRow("P_Phrases.names") = names
                         Next
 
                         For Each O_Phrases In ProductDetails("O_Phrases")
                             Dim title As String = O_Phrases("title").ToString()
                             Dim names As String = String.Join(" ", O_Phrases("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("O_Phrases.title") = title.ToString()
-                            veltanixProductRow("O_Phrases.names") = names.ToString()
+                            veltanixProductRow("O_Phrases.title") = title
+                            veltanixProductRow("O_Phrases.names") = names
                         Next
 
                         For Each PPP_Phrases In ProductDetails("PPP_Phrases")
                             Dim title As String = PPP_Phrases("title").ToString()
                             Dim names As String = String.Join(" ", PPP_Phrases("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("PPP_Phrases.title") = title.ToString()
-                            veltanixProductRow("PPP_Phrases.names") = names.ToString()
+                            veltanixProductRow("PPP_Phrases.title") = title
+                            veltanixProductRow("PPP_Phrases.names") = names
                         Next
 
                         ' Only the last link's url is kept.
@@ -205,8 +205,8 @@ Public Class SaveVeltanixData
                         For Each Storage In ProductDetails("Storage")
                             Dim title As String = Storage("title").ToString()
                             Dim names As String = String.Join(" ", Storage("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("Storage.title") = title.ToString()
-                            veltanixProductRow("Storage.names") = names.ToString()
+                            veltanixProductRow("Storage.title") = title
+                            veltanixProductRow("Storage.names") = names
                         Next
 
                         For Each Usage In ProductDetails("Usage")
@@ -216,29 +216,29 @@ Public Class SaveVeltanixData
                             ' space. For example, "x" & vbCrLf & "  y" becomes "x y". This makes
                             ' the later vbNewLine replacement at the UPDATE find nothing.
                             names = Text.RegularExpressions.Regex.Replace(names, "\s+", " ")
-                            veltanixProductRow("Usage.title") = title.ToString()
-                            veltanixProductRow("Usage.names") = names.ToString()
+                            veltanixProductRow("Usage.title") = title
+                            veltanixProductRow("Usage.names") = names
                         Next
 
                         For Each UsageAgainst In ProductDetails("UsageAgainst")
                             Dim title As String = UsageAgainst("title").ToString()
                             Dim names As String = String.Join(" ", UsageAgainst("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("UsageAgainst.title") = title.ToString()
+                            veltanixProductRow("UsageAgainst.title") = title
                             veltanixProductRow("UsageAgainst.names") = names
                         Next
 
                         For Each voc In ProductDetails("voc")
                             Dim title As String = voc("title").ToString()
                             Dim names As String = String.Join(" ", voc("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("voc.title") = title.ToString()
-                            veltanixProductRow("voc.names") = names.ToString()
+                            veltanixProductRow("voc.title") = title
+                            veltanixProductRow("voc.names") = names
                         Next
 
                         For Each MandatoryText In ProductDetails("MandatoryText")
                             Dim title As String = MandatoryText("title").ToString()
                             Dim names As String = String.Join(" ", MandatoryText("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("MandatoryText.title") = title.ToString()
-                            veltanixProductRow("MandatoryText.names") = names.ToString()
+                            veltanixProductRow("MandatoryText.title") = title
+                            veltanixProductRow("MandatoryText.names") = names
                         Next
 
                         ' LabelDescription through DetergentsRegulation join names with ", "
@@ -246,36 +246,36 @@ Public Class SaveVeltanixData
                         For Each LabelDescription In ProductDetails("LabelDescription")
                             Dim title As String = LabelDescription("title").ToString()
                             Dim names As String = String.Join(", ", LabelDescription("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("LabelDescription.title") = title.ToString()
-                            veltanixProductRow("LabelDescription.names") = names.ToString()
+                            veltanixProductRow("LabelDescription.title") = title
+                            veltanixProductRow("LabelDescription.names") = names
                         Next
 
                         For Each LabelInstruction In ProductDetails("LabelInstruction")
                             Dim title As String = LabelInstruction("title").ToString()
                             Dim names As String = String.Join(", ", LabelInstruction("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("LabelInstruction.title") = title.ToString()
-                            veltanixProductRow("LabelInstruction.names") = names.ToString()
+                            veltanixProductRow("LabelInstruction.title") = title
+                            veltanixProductRow("LabelInstruction.names") = names
                         Next
 
                         For Each LabelAdditionalInformation In ProductDetails("LabelAdditionalInformation")
                             Dim title As String = LabelAdditionalInformation("title").ToString()
                             Dim names As String = String.Join(", ", LabelAdditionalInformation("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("LabelAdditionalInformation.title") = title.ToString()
-                            veltanixProductRow("LabelAdditionalInformation.names") = names.ToString()
+                            veltanixProductRow("LabelAdditionalInformation.title") = title
+                            veltanixProductRow("LabelAdditionalInformation.names") = names
                         Next
 
                         For Each LabelExpirationDate In ProductDetails("LabelExpirationDate")
                             Dim title As String = LabelExpirationDate("title").ToString()
                             Dim names As String = String.Join(", ", LabelExpirationDate("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("LabelExpirationDate.title") = title.ToString()
-                            veltanixProductRow("LabelExpirationDate.names") = names.ToString()
+                            veltanixProductRow("LabelExpirationDate.title") = title
+                            veltanixProductRow("LabelExpirationDate.names") = names
                         Next
 
                         For Each DetergentsRegulation In ProductDetails("DetergentsRegulation")
                             Dim title As String = DetergentsRegulation("title").ToString()
                             Dim names As String = String.Join(", ", DetergentsRegulation("names").Select(Function(n) n.ToString()))
-                            veltanixProductRow("DetergentsRegulation.title") = title.ToString()
-                            veltanixProductRow("DetergentsRegulation.names") = names.ToString()
+                            veltanixProductRow("DetergentsRegulation.title") = title
+                            veltanixProductRow("DetergentsRegulation.names") = names
                         Next
 
                         ' Supplier may be absent or JSON null. Its nine columns then stay DBNull. If

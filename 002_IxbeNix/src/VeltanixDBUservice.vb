@@ -218,7 +218,7 @@ Public Class VeltanixDBUservice
 
 
         Catch ex As Exception
-            EventLog.WriteEntry("VeltanixDBUService", "ErrorVF1 @ line 154 " & GetLineNumber() & " Exception: " & ex.Message & vbCrLf & " Stack: " & ex.StackTrace & vbCrLf, EventLogEntryType.[Error])
+            EventLog.WriteEntry("VeltanixDBUService", "ErrorVF1 @ line 154 " & GetLineNumber() & " Exception: " & ex.Message & vbCrLf & " Stack: " & ex.StackTrace & vbCrLf, EventLogEntryType.Error)
             WriteToReport("Error @ line " & GetLineNumber() & " Exception:  " & ex.Message & vbCrLf & " Stack: " & ex.StackTrace)
             ' Handle the error as needed
             Return
@@ -234,7 +234,7 @@ Public Class VeltanixDBUservice
             Dim result As String = ExecuteHttpGetRequest(searchUrl, searchArgs, apiKey).Result
 
             ' Process the result as needed
-            Dim responseJson As String = "[" & result.ToString() & "]"
+            Dim responseJson As String = "[" & result & "]"
             ' Expects the body to be one JSON object. The brackets make it a one-element array, so
             ' ProcData can treat each element as a JObject holding a "products" array. A body that
             ' is already an array would become an array of arrays and fail the JObject cast in
@@ -247,7 +247,7 @@ Public Class VeltanixDBUservice
             End If
 
         Catch ex As Exception
-            EventLog.WriteEntry("VeltanixDBUService", "ErrorVF2 @ line 160 " & GetLineNumber() & " Exception: " & ex.Message & vbCrLf & " Stack: " & ex.StackTrace & vbCrLf, EventLogEntryType.[Error])
+            EventLog.WriteEntry("VeltanixDBUService", "ErrorVF2 @ line 160 " & GetLineNumber() & " Exception: " & ex.Message & vbCrLf & " Stack: " & ex.StackTrace & vbCrLf, EventLogEntryType.Error)
             WriteToReport("Error @ line " & GetLineNumber() & " Exception:  " & ex.Message & vbCrLf & " Stack: " & ex.StackTrace)
             ' Handle the error as needed
         End Try
@@ -593,8 +593,8 @@ Public Class VeltanixDBUservice
                                         ' ProductCode, Lang or Version column, Select throws
                                         ' outside the per-record Try and the whole run goes to the
                                         ' error e-mail.
-                                        Dim existingRows As DataRow() = DBdata.Select("ProductCode = '" & finProdCode & "' AND Lang = '" & languageObj("lang").ToString.Replace("'", "''") & "' AND Version = '" & finDateTime.ToString & "'")
-                                        Dim existingRows_Outdated As DataRow() = DBdata.Select("ProductCode = '" & finProdCode & "' AND Lang = '" & languageObj("lang").ToString.Replace("'", "''") & "' AND Version <> '" & finDateTime.ToString & "'")
+                                        Dim existingRows As DataRow() = DBdata.Select("ProductCode = '" & finProdCode & "' AND Lang = '" & languageObj("lang").ToString.Replace("'", "''") & "' AND Version = '" & finDateTime & "'")
+                                        Dim existingRows_Outdated As DataRow() = DBdata.Select("ProductCode = '" & finProdCode & "' AND Lang = '" & languageObj("lang").ToString.Replace("'", "''") & "' AND Version <> '" & finDateTime & "'")
                                         Try
                                             ' Duplicates are judged per kind: two current rows or
                                             ' two older rows skip the entry. One current row plus
@@ -603,7 +603,7 @@ Public Class VeltanixDBUservice
                                             If existingRows.Length > 1 OrElse existingRows_Outdated.Length > 1 Then
                                                 ' Multiple records found for the same product code and language, indicating duplicate data
                                                 ' Handle the duplicate data error
-                                                WriteToReport("Multiple records found for ProductCode: " & finProdCode & ", Language: " & languageObj("lang").ToString & ", Version: " & finDateTime.ToString & ". Please check the Veltanix data for duplicates.")
+                                                WriteToReport("Multiple records found for ProductCode: " & finProdCode & ", Language: " & languageObj("lang").ToString & ", Version: " & finDateTime & ". Please check the Veltanix data for duplicates.")
                                                 ' Counted here because Continue For skips the
                                                 ' increment at the end of the language loop.
                                                 pulledFromDBCounter = pulledFromDBCounter + 1
@@ -622,8 +622,8 @@ Public Class VeltanixDBUservice
                                             ' SaveVeltanixData.LabelModel with the same arguments;
                                             ' only the log text and counter differ here.
                                             If existingRows.Length > 0 Then
-                                                WriteToReport("Record: " & finProdCode & ", language: " & languageObj("lang").ToString & " is up to date. RevDate: " & finDateTime.ToString)
-                                                EventLog.WriteEntry("VeltanixDBUService", "Record: " & finProdCode & ", language: " & languageObj("lang").ToString & " is up to date. RevDate: " & finDateTime.ToString, EventLogEntryType.Information)
+                                                WriteToReport("Record: " & finProdCode & ", language: " & languageObj("lang").ToString & " is up to date. RevDate: " & finDateTime)
+                                                EventLog.WriteEntry("VeltanixDBUService", "Record: " & finProdCode & ", language: " & languageObj("lang").ToString & " is up to date. RevDate: " & finDateTime, EventLogEntryType.Information)
                                                 upToDateCounter = upToDateCounter + 1
                                             ElseIf existingRows_Outdated.Length > 0 Then
                                                 ' Update the existing record
@@ -681,7 +681,7 @@ Public Class VeltanixDBUservice
                              "<li><strong>Records inserted:</strong> " & insertedCounter.ToString() & "</li>" &
                              "</ul>" &
                              "<p style='font-size: 14px;'>For a detailed report, please refer to the attached file.</p>" &
-                             "<p style='font-style: italic; font-size: 14px;'>Task successfully completed on " & DateAndTime.Now.ToString("dd.MM.yyyy HH:mm") & ".</p>" &
+                             "<p style='font-style: italic; font-size: 14px;'>Task successfully completed on " & DateTime.Now.ToString("dd.MM.yyyy HH:mm") & ".</p>" &
                              "<hr style='border: none; border-top: 1px solid #e0e0e0; margin: 20px 0;'>" &
                              "<p style='text-align: center; font-size: 12px; color: #888;'>This is an automated message from VeltanixDBUservice. Please do not reply to this email.</p>" &
                              "</div></body></html>"
@@ -706,7 +706,7 @@ Public Class VeltanixDBUservice
                        "<li><strong>Stack trace:</strong><br><pre style='background-color: #f8f8f8; padding: 10px; border: 1px solid #e0e0e0; white-space: pre-wrap;'>" & ex.StackTrace & "</pre></li>" &
                        "</ul>" &
                        "<p style='font-size: 14px;'>Please review the details above and take appropriate action to resolve the issue.</p>" &
-                       "<p style='font-style: italic; font-size: 14px;'>Error occurred on " & DateAndTime.Now.ToString("dd.MM.yyyy HH:mm") & ".</p>" &
+                       "<p style='font-style: italic; font-size: 14px;'>Error occurred on " & DateTime.Now.ToString("dd.MM.yyyy HH:mm") & ".</p>" &
                        "<hr style='border: none; border-top: 1px solid #e0e0e0; margin: 20px 0;'>" &
                        "<p style='text-align: center; font-size: 12px; color: #888;'>This is an automated error report from VeltanixDBUservice. Please do not reply to this email.</p>" &
                        "</div></body></html>"
