@@ -610,7 +610,6 @@ Public Class SaveVeltanixData
                                     MSSQLcommand.Parameters.AddWithValue("@Lang", Lang)
                                     MSSQLcommand.Parameters.AddWithValue("@lang_code", lang_code)
                                     MSSQLcommand.ExecuteNonQuery()
-                                    SQLConnection2.Close()
                                     System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Record updated successfully", EventLogEntryType.Information)
                                     Exit Try
                                 Catch ex As SqlException
@@ -830,7 +829,6 @@ Public Class SaveVeltanixData
                                     MSSQLcommand.Parameters.AddWithValue("@Lang", rowValues("Lang"))
                                     MSSQLcommand.Parameters.AddWithValue("@lang_code", rowValues("lang_code"))
                                     MSSQLcommand.ExecuteNonQuery()
-                                    SQLConnection2.Close()
                                     System.Diagnostics.EventLog.WriteEntry("VeltanixDBUService", "Record inserted successfully", EventLogEntryType.Information)
                                     Exit Try
                                 Catch ex As SqlException

@@ -623,7 +623,6 @@ Public Class SaveVeltanixData
                                     ' Only one row is affected, since the count above found
                                     ' exactly one.
                                     Command.ExecuteNonQuery()
-                                    dbConnection.Close()
 
                                 REM On error SQL
                                 Catch sql_Esx As SqlClient.SqlException
@@ -836,7 +835,6 @@ Public Class SaveVeltanixData
                                     Command.Parameters.AddWithValue("@Lang", row("Lang"))
                                     Command.Parameters.AddWithValue("@lang_code", row("lang_code"))
                                     Command.ExecuteNonQuery()
-                                    dbConnection.Close()
                                 REM On error SQL
                                 Catch sql_esX As SqlClient.SqlException
                                     EventLog.WriteEntry("VeltanixDBUService", "SQL Error @ line " & GetLineNumber() & " while inserting records with message: " & sql_esX.Message, EventLogEntryType.Error)
