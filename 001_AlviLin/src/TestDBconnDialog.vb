@@ -155,8 +155,6 @@ Public Class TestDBconnDialog
             ' Calls from the test thread are re-run on the UI thread through Invoke.
             If TB.InvokeRequired Then
                 TB.Invoke(New AppendBoxDelegate(AddressOf AppendBox), TB, txt)
-                ' The UI thread's call has moved the caret already.
-                Return
             Else
                 TB.AppendText(DateTime.Now.ToString(logDateFormat) & " | ")
                 TB.AppendText(txt & vbNewLine)
