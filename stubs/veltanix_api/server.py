@@ -60,10 +60,11 @@ def label(data, query):
         body.setdefault(field, [])
     for field in TEXT_FIELDS:
         body.setdefault(field, "")
-    supplier = body.setdefault("Supplier", {}) or {}  # a Supplier that the data file sets to null stays null
-    for field in SUPPLIER_FIELDS:
-        supplier.setdefault(field, "")
-    supplier.setdefault("titles", [])
+    supplier = body.setdefault("Supplier", {})
+    if supplier is not None:  # a Supplier that the data file sets to null stays null
+        for field in SUPPLIER_FIELDS:
+            supplier.setdefault(field, "")
+        supplier.setdefault("titles", [])
     return 200, {"product": body, "warning": product.get("warning")}
 
 
