@@ -313,7 +313,6 @@ Public Class Main
 
             selectAdapter.Fill(DBdata)
             Me.Inform(Color.Black, "Processing results ...")
-            conToChemiuData.Close()
             End Using
 
         Catch ex As SqlException
@@ -853,7 +852,6 @@ Public Class Main
             Dim selectAdapter As New SqlDataAdapter(selectCommand)
 
             selectAdapter.Fill(DBdata)
-            conToChemiuData.Close()
             End Using
 
             DGV_MainTBL.Rows.Clear()

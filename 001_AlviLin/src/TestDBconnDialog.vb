@@ -111,7 +111,6 @@ Public Class TestDBconnDialog
                         End While
                     End If
                     lastproductdatareader.Close()
-                    Sqlconn1.Close()
                 End If
             End If
 
