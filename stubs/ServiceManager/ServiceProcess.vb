@@ -96,7 +96,11 @@ Namespace System.ServiceProcess
         ''' <summary>The process id in the lock file, when that process still runs; else 0.</summary>
         Private Function RunningPid() As Integer
             Dim pid As Integer
-            If File.Exists(LockOf(ServiceName)) AndAlso Integer.TryParse(File.ReadAllText(LockOf(ServiceName)).Trim(), pid) AndAlso Directory.Exists("/proc/" & pid) Then Return pid
+            Try
+                If File.Exists(LockOf(ServiceName)) AndAlso Integer.TryParse(File.ReadAllText(LockOf(ServiceName)).Trim(), pid) AndAlso Directory.Exists("/proc/" & pid) Then Return pid
+            Catch ex As FileNotFoundException
+                ' mono-service removes the lock file as it ends, which may fall between the check and the read.
+            End Try
             Return 0
         End Function
 
