@@ -177,10 +177,12 @@ Public Class ServiceTests
 
     ''' <summary>Sets the schedule to the current minute and lets the timer's minute pass.</summary>
     Private Function TickAt(frequency As String, day As String) As List(Of String)
+        Dim before = TestEnv.EventLogMessages().Count
+        ' The tick must fall in the minute written here, so it is not written in a minute's last second.
+        If Date.Now.Second = 59 Then Threading.Thread.Sleep(1500)
         Dim now = Date.Now
         TestEnv.Write("\Settings\DBUpdater", "UpdateFrequency", frequency, "DayOfWeek", day,
                       "UpdateTimeH", now.Hour.ToString("00"), "UpdateTimeM", now.Minute.ToString("00"))
-        Dim before = TestEnv.EventLogMessages().Count
         service.firstStart = False
         service.Tick()
         Return TestEnv.EventLogMessages().Skip(before).ToList()
